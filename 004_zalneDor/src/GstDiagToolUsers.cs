@@ -7,6 +7,12 @@ namespace zalneDor
 {
     public class GstDiagToolUsers
     {
+        /// <summary>The modes of GetUsers: the list of users (one user is DoWhat 2).</summary>
+        public enum EnumDoWhat
+        {
+            GetUsers = 1
+        }
+
         public int DoWhat
         {
             get
