@@ -70,6 +70,7 @@ namespace DevExpress.XtraEditors
         public HyperlinkLabelControl()
         {
             ForeColor = Color.Blue;
+            AutoSize = true;
             Appearance = new LabelAppearance(this);
             Click += (s, e) => HyperlinkClick?.Invoke(this, new HyperlinkClickEventArgs { Text = Text });
         }
