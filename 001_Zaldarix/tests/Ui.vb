@@ -1,0 +1,85 @@
+Imports System.Reflection
+Imports System.Threading
+
+''' <summary>
+''' Runs the program's forms as a user meets them: each call runs on its own UI thread, and every
+''' window that opens on it (message boxes, the program's dialogs) is handed to the test's handler,
+''' which reads it, acts in it and closes it. The texts of the message boxes are kept in Messages.
+''' </summary>
+Friend Class Ui
+
+    Public ReadOnly Messages As New List(Of String)
+    Private ReadOnly _Answers As New Queue(Of DialogResult)
+    Private ReadOnly _Handlers As New Dictionary(Of Type, Action(Of Form))
+    Private ReadOnly _Seen As New HashSet(Of Form)
+
+    ''' <summary>
+    ''' The program reads its settings beside its exe (Application.StartupPath), which under the
+    ''' test host is the host's folder: the files the build put beside the tests are laid there.
+    ''' </summary>
+    Shared Sub New()
+        Dim cFrom As String = AppDomain.CurrentDomain.BaseDirectory
+        For Each cFile In {"config.xml", "license.xml", "Zaldarix.sql", "download-images-backup/image_list.txt",
+                           "download-images-backup/picture_a.jpg", "download-images-backup/picture_b.jpg", "download-images-backup/picture_c.jpg"}
+            Dim cTo As String = IO.Path.Combine(Application.StartupPath, cFile)
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(cTo))
+            IO.File.Copy(IO.Path.Combine(cFrom, cFile), cTo, True)
+        Next
+        IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, "download-images"))
+    End Sub
+
+    ''' <summary>Answers the next message boxes in turn (then OK, or Yes for a question).</summary>
+    Public Function Answer(ParamArray aResults As DialogResult()) As Ui
+        For Each r In aResults
+            _Answers.Enqueue(r)
+        Next
+        Return Me
+    End Function
+
+    ''' <summary>What to do when a form of this type opens; it must close the form.</summary>
+    Public Function OnForm(Of T As Form)(aHandler As Action(Of T)) As Ui
+        _Handlers(GetType(T)) = Sub(f) aHandler(DirectCast(f, T))
+        Return Me
+    End Function
+
+    Public Sub Run(aAction As Action)
+        Dim oError As Exception = Nothing
+        Dim oThread As New Thread(
+            Sub()
+                Dim oTimer As New System.Windows.Forms.Timer With {.Interval = 100}
+                AddHandler oTimer.Tick, AddressOf Tick
+                oTimer.Start()
+                Try
+                    aAction()
+                Catch ex As Exception
+                    oError = ex
+                Finally
+                    oTimer.Dispose()
+                End Try
+            End Sub)
+        oThread.SetApartmentState(ApartmentState.STA)
+        oThread.Start()
+        If Not oThread.Join(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("The window did not close.")
+        If oError IsNot Nothing Then Throw New Exception(oError.Message, oError)
+    End Sub
+
+    Private Sub Tick(sender As Object, e As EventArgs)
+        For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList
+            If Not oForm.Visible OrElse _Seen.Contains(oForm) Then Continue For
+            If oForm.GetType.Name = "MessageBoxForm" Then
+                _Seen.Add(oForm)
+                Dim oField = oForm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Messages.Add(oForm.Text & ": " & CStr(oField?.GetValue(oForm)))
+                Dim oButtons = oForm.GetType.GetField("msgbox_buttons", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Dim eButtons As MessageBoxButtons = If(oButtons Is Nothing, MessageBoxButtons.OK, CType(oButtons.GetValue(oForm), MessageBoxButtons))
+                oForm.DialogResult = If(_Answers.Count > 0, _Answers.Dequeue,
+                                        If(eButtons = MessageBoxButtons.YesNo, DialogResult.Yes, DialogResult.OK))
+                oForm.Close()
+            ElseIf _Handlers.ContainsKey(oForm.GetType) Then
+                _Seen.Add(oForm)
+                _Handlers(oForm.GetType)(oForm)
+            End If
+        Next
+    End Sub
+
+End Class
