@@ -10,6 +10,7 @@ Friend Class Ui
 
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly _Answers As New Queue(Of DialogResult)
+    Private ReadOnly _Files As New Queue(Of String)
     Private ReadOnly _Handlers As New Dictionary(Of Type, Action(Of Form))
     Private ReadOnly _Seen As New HashSet(Of Form)
 
@@ -32,6 +33,14 @@ Friend Class Ui
     Public Function Answer(ParamArray aResults As DialogResult()) As Ui
         For Each r In aResults
             _Answers.Enqueue(r)
+        Next
+        Return Me
+    End Function
+
+    ''' <summary>The files to choose in the next file dialogs, in turn (then Cancel).</summary>
+    Public Function Pick(ParamArray aPaths As String()) As Ui
+        For Each p In aPaths
+            _Files.Enqueue(p)
         Next
         Return Me
     End Function
@@ -59,7 +68,7 @@ Friend Class Ui
             End Sub)
         oThread.SetApartmentState(ApartmentState.STA)
         oThread.Start()
-        If Not oThread.Join(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("The window did not close.")
+        If Not oThread.Join(TimeSpan.FromMinutes(1)) Then Throw New TimeoutException("The window did not close.")
         If oError IsNot Nothing Then Throw New Exception(oError.Message, oError)
     End Sub
 
@@ -75,9 +84,22 @@ Friend Class Ui
                 oForm.DialogResult = If(_Answers.Count > 0, _Answers.Dequeue,
                                         If(eButtons = MessageBoxButtons.YesNo, DialogResult.Yes, DialogResult.OK))
                 oForm.Close()
-            ElseIf _Handlers.ContainsKey(oForm.GetType) Then
+            ElseIf oForm.GetType.Name = "DialogForm" Then
                 _Seen.Add(oForm)
-                _Handlers(oForm.GetType)(oForm)
+                Dim oDialog As Object = oForm.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oForm)
+                If _Files.Count > 0 Then
+                    Dim oFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+                    DirectCast(GetType(FileDialog).GetField("fileNameComboBox", oFlags).GetValue(oDialog), ComboBox).Text = _Files.Dequeue
+                    DirectCast(GetType(FileDialog).GetField("openSaveButton", oFlags).GetValue(oDialog), Button).PerformClick()
+                Else
+                    oForm.DialogResult = DialogResult.Cancel
+                    oForm.Close()
+                End If
+            ElseIf _Handlers.ContainsKey(oForm.GetType) AndAlso
+                   CBool(GetType(Form).GetField("shown_raised", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oForm)) Then
+                _Seen.Add(oForm)
+                Dim oHandler = _Handlers(oForm.GetType)
+                oForm.BeginInvoke(Sub() oHandler(oForm))
             End If
         Next
     End Sub

@@ -1,0 +1,33 @@
+Public Class MainWindowTests
+
+    <Fact>
+    Public Sub MainWindow_ShowsTheUserAndBanner_OpensAbout_AndLogsOut()
+        Db.Reset()
+        Db.SignIn("admin")
+        Dim oSplash As frmSplash = Nothing
+        Call New Ui().Run(Sub() Form_Init(oSplash, True))
+        Dim oMain As frmMain = Nothing
+        Dim cStatus As String = Nothing, cAbout As String = Nothing
+        Dim bBanner As Boolean
+        Dim oUi As New Ui
+        oUi.OnForm(Of frmAbout)(Sub(f)
+                                    cAbout = String.Join("|", {f.lblProductName.Text, f.lblVersionNumber.Text, f.lblCompanyName.Text, f.lblCopyright.Text})
+                                    f.btnClose.PerformClick()
+                                End Sub)
+        oUi.OnForm(Of frmMain)(Sub(f)
+                                   cStatus = f.tssUserName.Text & "|" & f.tssLoginDT.Text
+                                   bBanner = f.pbBanner.Image IsNot Nothing AndAlso f.pbBanner.Tag.ToString.StartsWith("http")
+                                   f.btnAbout.PerformClick()
+                                   f.btnLogOut.PerformClick()
+                               End Sub)
+        oUi.Run(Sub() Form_Init(oMain, True))
+        Form_Dispose(oMain)
+
+        Assert.Equal("User Name : ADMIN|Login Date Time : " & pUser.LogInDateTime.ToString, cStatus)
+        Assert.True(bBanner, String.Join(vbLf, oUi.Messages))
+        Assert.Equal("Zaldarix GST Diagnostic Tool|Version 1.0.0.0|Zaldarix|Copyright © Zaldarix", cAbout)
+        Assert.StartsWith("Log Out Now?", oUi.Messages.Single)
+        Assert.True(pUser.LoggedOut)
+    End Sub
+
+End Class
