@@ -72,6 +72,26 @@ Friend Class Ui
         If oError IsNot Nothing Then Throw New Exception(oError.Message, oError)
     End Sub
 
+    ''' <summary>A click of the user on the control (a label, a link).</summary>
+    Public Shared Sub Click(aControl As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(aControl, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>A press of the mouse on a cell of the grid's view, found by the column's field name.</summary>
+    Public Shared Sub MouseDownOnCell(aGrid As DevExpress.XtraGrid.GridControl, aFieldName As String, aRow As Integer)
+        Dim oGrid = aGrid.Controls.OfType(Of DataGridView).Single
+        Dim oCell = oGrid.GetCellDisplayRectangle(oGrid.Columns(aFieldName).Index, aRow, False)
+        Dim oArgs As New MouseEventArgs(MouseButtons.Left, 1, oCell.X + 3, oCell.Y + 3, 0)
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oGrid, {oArgs})
+    End Sub
+
+    ''' <summary>The rows an exported .xlsx file holds below its header, as text.</summary>
+    Public Shared Function ReadXlsx(aPath As String) As List(Of String)
+        Using oBook As New ClosedXML.Excel.XLWorkbook(aPath)
+            Return oBook.Worksheet(1).RowsUsed.Select(Function(r) String.Join("|", r.Cells.Select(Function(c) c.GetString))).ToList
+        End Using
+    End Function
+
     Private Sub Tick(sender As Object, e As EventArgs)
         For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList
             If Not oForm.Visible OrElse _Seen.Contains(oForm) Then Continue For

@@ -1,0 +1,78 @@
+Imports DevExpress.XtraGrid.Views.Grid
+
+Public Class BatchReviewTests
+
+    ''' <summary>Opens the batch's window as the GAF list does and hands it to the test.</summary>
+    Private Shared Function Open(aUi As Ui, aBatchId As Integer, aAction As Action(Of frmGafInfo)) As Ui
+        Dim oGafInfo As frmGafInfo = Nothing
+        aUi.OnForm(Of frmGafInfo)(Sub(f)
+                                      aAction(f)
+                                      f.Close()
+                                  End Sub)
+        aUi.Run(Sub() Form_Init(oGafInfo, aBatchId, True))
+        Return aUi
+    End Function
+
+    Private Shared Function ImportVersion1() As Integer
+        Db.Reset()
+        Db.SignIn("admin")
+        GafImportTests.Import(True, GafFiles.Write("v1.txt", GafFiles.Version1), GafFiles.Write("tap.txt", GafFiles.Tap))
+        Return GafImportTests.LastBatchId
+    End Function
+
+    <Fact>
+    Public Sub OpenedBatch_ShowsEachTab_AndTheProblemsOfADescription()
+        Dim iBatch = ImportVersion1()
+        Dim oCounts As New List(Of String)
+        Dim cLine As String = Nothing
+        Open(New Ui, iBatch,
+             Sub(f)
+                 For Each oTab In {f.tpRowCompany, f.tpRowPurchase, f.tpRowSupply, f.tpRowLedger, f.tpRowFooter, f.tpTapReturns, f.tpProblemSummary}
+                     f.tcGafInfo.SelectedTab = oTab
+                 Next
+                 For Each oView In {f.gvCompany, f.gvPurchase, f.gvSupply, f.gvLedger, f.gvFooter, f.gvTapReturns01, f.gvTapReturns02, f.gvTapHidden}
+                     oCounts.Add(oView.Name & "=" & oView.RowCount)
+                 Next
+                 Dim iRow = Enumerable.Range(0, f.gvProblemSummary.RowCount).Single(Function(r) f.gvProblemSummary.GetRowCellValue(r, "Description").ToString = "Line 12: Unknown record type detected.")
+                 Dim oGrid = f.gcProblemSummary.Controls.OfType(Of DataGridView).Single
+                 Dim oCell = oGrid.GetCellDisplayRectangle(0, iRow, False)
+                 GetType(frmGafInfo).GetMethod("DoRow_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                     .Invoke(f, {f.gvProblemSummary, New Point(oCell.X + 3, oCell.Y + 3), "Description"})
+                 oCounts.Add(f.tcGafInfo.SelectedTab.Name & "=" & f.gvProblemDetails.RowCount)
+                 cLine = f.gvProblemDetails.GetRowCellValue(0, "Line").ToString
+             End Sub)
+        Assert.Equal({"gvCompany=1", "gvPurchase=4", "gvSupply=3", "gvLedger=2", "gvFooter=1", "gvTapReturns01=1", "gvTapReturns02=1", "gvTapHidden=1",
+                      "tpProblemDetails=1"}, oCounts)
+        Assert.Equal("X|unknown|", cLine)
+    End Sub
+
+    <Fact>
+    Public Sub Comparison_DrillsDownFromSectionToTaxCodeToLines_AndExports()
+        Dim iBatch = ImportVersion1()
+        Dim cFile = IO.Path.Combine(IO.Path.GetTempPath, "zaldarix-tests", "details.xlsx")
+        IO.File.Delete(cFile)
+        Dim oSeen As New List(Of String)
+        Dim oUi As New Ui
+        oUi.Pick(cFile)
+        oUi.OnForm(Of frmGafSummary)(Sub(f)
+                                         oSeen.Add(f.lblSection.Text & "|" & f.lblAmt.Text & "|" & f.gvSummary.GetRowCellValue(0, "Tax Code").ToString)
+                                         Ui.MouseDownOnCell(f.gcSummary, "Amount", 0)
+                                         f.Close()
+                                     End Sub)
+        oUi.OnForm(Of frmGafDetails)(Sub(f)
+                                         oSeen.Add(f.lblTaxCode.Text & "|" & f.gvDetails.RowCount & "|" & f.gvDetails.GetRowCellDisplayText(0, f.gvDetails.Columns("Purchase Value MYR")))
+                                         f.btnExport.PerformClick()
+                                         f.Close()
+                                     End Sub)
+        Open(oUi, iBatch, Sub(f)
+                              Dim oView = f.gvComparison
+                              Dim iRow = Enumerable.Range(0, oView.RowCount).Single(Function(r) oView.GetRowCellValue(r, "Section").ToString.StartsWith("6a)"))
+                              oSeen.Add(oView.GetRowCellDisplayText(iRow, oView.Columns("From GAF Lines")) & "|" & oView.GetRowCellDisplayText(iRow, oView.Columns("GAF Lines vs TAP")))
+                              Ui.MouseDownOnCell(f.gcComparison, "From GAF Lines", iRow)
+                          End Sub)
+        Assert.Equal({"2,000.00|-400.00", "6a). Total Value of Standard Rated Acquisition|2,000.00|TX", "TX|3|1,000.00"}, oSeen)
+        Assert.Equal(4, Ui.ReadXlsx(cFile).Count)
+        Assert.Contains("Export Done!", oUi.Messages.Last)
+    End Sub
+
+End Class
