@@ -75,4 +75,68 @@ Public Class BatchReviewTests
         Assert.Contains("Export Done!", oUi.Messages.Last)
     End Sub
 
+    ''' <summary>Clicks each diagnostic link of the batch; gives what each summary window showed.</summary>
+    Private Shared Function Diagnose(aBatchId As Integer) As List(Of String)
+        Dim oSeen As New List(Of String)
+        Dim oUi As New Ui
+        oUi.OnForm(Of frmGafSummary)(Sub(f)
+                                         Dim oView = f.gvSummary
+                                         If f.lblSection.Text.StartsWith("Compare") Then
+                                             oSeen.Add(String.Join(",", Enumerable.Range(0, oView.RowCount).Select(Function(r) oView.GetRowCellDisplayText(r, oView.Columns("Difference")))))
+                                         Else
+                                             oSeen.Add(oView.RowCount & " " & f.lblAmt.Text.Split("."c)(0))
+                                         End If
+                                         f.Close()
+                                     End Sub)
+        Open(oUi, aBatchId, Sub(f)
+                                For Each oLink In {f.hlcFindDuplicateInvoicePurchase, f.hlcFindDuplicateInvoiceSupply, f.hlcFindInvalidTaxCodePurchase,
+                                                   f.hlcFindInvalidTaxCodeSupply, f.hlcFindUnledgerInvoicePurchase, f.hlcFindUnledgerInvoiceSupply, f.hlcCheckCount}
+                                    Ui.Click(oLink)
+                                Next
+                            End Sub)
+        Return oSeen
+    End Function
+
+    <Fact>
+    Public Sub Diagnostics_FindTheFaultsOfAFaultyBatch_AndNoneInACleanOne()
+        Assert.Equal({"1 Ooops! You have duplicate invoice in Purchase records",
+                      "0 Congratulations! You do not have duplicate invoice in Supply records",
+                      "1 Ooops! You have 1 invalid tax code(s) in Purchase records",
+                      "1 Ooops! You have 1 invalid tax code(s) in Supply records",
+                      "2 Ooops! You have Purchase invoice which not listed in Ledger",
+                      "2 Ooops! You have Supply invoice which not listed in Ledger",
+                      "-1,0,0"}, Diagnose(ImportVersion1()))
+
+        GafImportTests.Import(False, GafFiles.Write("v2.txt", GafFiles.Version2), GafFiles.Write("tap.txt", GafFiles.Tap))
+        Assert.Equal({"0 Congratulations! You do not have duplicate invoice in Purchase records",
+                      "0 Congratulations! You do not have duplicate invoice in Supply records",
+                      "0 Congratulations! You do not have invalid tax code in Purchase records",
+                      "0 Congratulations! You do not have invalid tax code in Supply records",
+                      "0 Congratulations! All your Purchase invoices are listed in Ledger",
+                      "0 Congratulations! All your Supply invoices are listed in Ledger",
+                      "0,0,0"}, Diagnose(GafImportTests.LastBatchId))
+    End Sub
+
+    <Fact>
+    Public Sub MatchWithLedger_TotalsByInvoice_NarrowsWithTheFilter_AndExports()
+        Dim iBatch = ImportVersion1()
+        Dim cFile = IO.Path.Combine(IO.Path.GetTempPath, "zaldarix-tests", "pivot.xlsx")
+        IO.File.Delete(cFile)
+        Dim oSeen As New List(Of String)
+        Dim oUi As New Ui
+        oUi.Pick(cFile)
+        oUi.OnForm(Of frmDoubleEntry)(Sub(f)
+                                          Dim oResult = f.pgcView.Result
+                                          oSeen.Add(oResult.Rows.Count & "|" & oResult.Rows(0)("Supplier Name").ToString & "|" & oResult.Rows(0)("Grand Total | Debit").ToString)
+                                          f.txtInvoiceNo.Text = "none"
+                                          f.btnApplyFilter.PerformClick()
+                                          oSeen.Add(f.pgcView.Result.Rows.Count.ToString)
+                                          f.btnExport.PerformClick()
+                                          f.Close()
+                                      End Sub)
+        Open(oUi, iBatch, Sub(f) Ui.Click(f.hlcMatchInvoiceLedgerPurchase))
+        Assert.Equal({"1|Supplier One|2,000.00", "0"}, oSeen)
+        Assert.Single(Ui.ReadXlsx(cFile))
+    End Sub
+
 End Class
