@@ -68,13 +68,18 @@ Friend Class Ui
             End Sub)
         oThread.SetApartmentState(ApartmentState.STA)
         oThread.Start()
-        If Not oThread.Join(TimeSpan.FromMinutes(1)) Then Throw New TimeoutException("The window did not close.")
+        If Not oThread.Join(TimeSpan.FromMinutes(1)) Then Throw New TimeoutException("The window did not close. " & String.Join(" / ", Messages))
         If oError IsNot Nothing Then Throw New Exception(oError.Message, oError)
     End Sub
 
     ''' <summary>A click of the user on the control (a label, a link).</summary>
     Public Shared Sub Click(aControl As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(aControl, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>A double click of the user on a row of a list.</summary>
+    Public Shared Sub DoubleClickRow(aGrid As DataGridView, aRow As Integer)
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(aGrid, {New DataGridViewCellEventArgs(1, aRow)})
     End Sub
 
     ''' <summary>A press of the mouse on a cell of the grid's view, found by the column's field name.</summary>
