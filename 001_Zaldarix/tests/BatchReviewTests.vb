@@ -25,11 +25,15 @@ Public Class BatchReviewTests
         Dim iBatch = ImportVersion1()
         Dim oCounts As New List(Of String)
         Dim cLine As String = Nothing
-        Open(New Ui, iBatch,
+        Dim cFile = IO.Path.Combine(IO.Path.GetTempPath, "zaldarix-tests", "purchase.xlsx")
+        IO.File.Delete(cFile)
+        Open(New Ui().Pick(cFile), iBatch,
              Sub(f)
                  For Each oTab In {f.tpRowCompany, f.tpRowPurchase, f.tpRowSupply, f.tpRowLedger, f.tpRowFooter, f.tpTapReturns, f.tpProblemSummary}
                      f.tcGafInfo.SelectedTab = oTab
                  Next
+                 f.tcGafInfo.SelectedTab = f.tpRowPurchase
+                 f.btnExport.PerformClick()
                  For Each oView In {f.gvCompany, f.gvPurchase, f.gvSupply, f.gvLedger, f.gvFooter, f.gvTapReturns01, f.gvTapReturns02, f.gvTapHidden}
                      oCounts.Add(oView.Name & "=" & oView.RowCount)
                  Next
@@ -44,6 +48,7 @@ Public Class BatchReviewTests
         Assert.Equal({"gvCompany=1", "gvPurchase=4", "gvSupply=3", "gvLedger=2", "gvFooter=1", "gvTapReturns01=1", "gvTapReturns02=1", "gvTapHidden=1",
                       "tpProblemDetails=1"}, oCounts)
         Assert.Equal("X|unknown|", cLine)
+        Assert.Equal(5, Ui.ReadXlsx(cFile).Count)
     End Sub
 
     <Fact>
@@ -76,9 +81,10 @@ Public Class BatchReviewTests
     End Sub
 
     ''' <summary>Clicks each diagnostic link of the batch; gives what each summary window showed.</summary>
-    Private Shared Function Diagnose(aBatchId As Integer) As List(Of String)
+    Private Shared Function Diagnose(aBatchId As Integer, Optional aExportFile As String = Nothing) As List(Of String)
         Dim oSeen As New List(Of String)
         Dim oUi As New Ui
+        If aExportFile IsNot Nothing Then oUi.Pick(aExportFile)
         oUi.OnForm(Of frmGafSummary)(Sub(f)
                                          Dim oView = f.gvSummary
                                          If f.lblSection.Text.StartsWith("Compare") Then
@@ -86,6 +92,7 @@ Public Class BatchReviewTests
                                          Else
                                              oSeen.Add(oView.RowCount & " " & f.lblAmt.Text.Split("."c)(0))
                                          End If
+                                         f.btnExport.PerformClick()
                                          f.Close()
                                      End Sub)
         Open(oUi, aBatchId, Sub(f)
@@ -99,13 +106,16 @@ Public Class BatchReviewTests
 
     <Fact>
     Public Sub Diagnostics_FindTheFaultsOfAFaultyBatch_AndNoneInACleanOne()
+        Dim cFile = IO.Path.Combine(IO.Path.GetTempPath, "zaldarix-tests", "duplicates.xlsx")
+        IO.File.Delete(cFile)
         Assert.Equal({"1 Ooops! You have duplicate invoice in Purchase records",
                       "0 Congratulations! You do not have duplicate invoice in Supply records",
                       "1 Ooops! You have 1 invalid tax code(s) in Purchase records",
                       "1 Ooops! You have 1 invalid tax code(s) in Supply records",
                       "2 Ooops! You have Purchase invoice which not listed in Ledger",
                       "2 Ooops! You have Supply invoice which not listed in Ledger",
-                      "-1,0,0"}, Diagnose(ImportVersion1()))
+                      "-1,0,0"}, Diagnose(ImportVersion1(), cFile))
+        Assert.Equal({"Invoice No.|Invoice Date|Supplier Name|Supplier BRN|Supplier GST No.|Line No.|Count", "PI-001|05/01/2017|Supplier One|111-A||1|2"}, Ui.ReadXlsx(cFile))
 
         GafImportTests.Import(False, GafFiles.Write("v2.txt", GafFiles.Version2), GafFiles.Write("tap.txt", GafFiles.Tap))
         Assert.Equal({"0 Congratulations! You do not have duplicate invoice in Purchase records",

@@ -93,7 +93,8 @@ Friend Class Ui
     ''' <summary>The rows an exported .xlsx file holds below its header, as text.</summary>
     Public Shared Function ReadXlsx(aPath As String) As List(Of String)
         Using oBook As New ClosedXML.Excel.XLWorkbook(aPath)
-            Return oBook.Worksheet(1).RowsUsed.Select(Function(r) String.Join("|", r.Cells.Select(Function(c) c.GetString))).ToList
+            Dim iLast = oBook.Worksheet(1).LastColumnUsed.ColumnNumber
+            Return oBook.Worksheet(1).RowsUsed.Select(Function(r) String.Join("|", r.Cells(1, iLast).Select(Function(c) c.GetString))).ToList
         End Using
     End Function
 
