@@ -154,7 +154,6 @@ Partial Public Class frmGafInfo
         pbReadFile.Value = Math.Min(aCurrent, pbReadFile.Maximum)
         lblProgressCount.Text = aSummaryText
         lblErrorCount.Text = aDetailText
-        Application.DoEvents()
     End Sub
 
 #End Region
