@@ -73,9 +73,10 @@ Public Class BatchReviewTests
                               Dim oView = f.gvComparison
                               Dim iRow = Enumerable.Range(0, oView.RowCount).Single(Function(r) oView.GetRowCellValue(r, "Section").ToString.StartsWith("6a)"))
                               oSeen.Add(oView.GetRowCellDisplayText(iRow, oView.Columns("From GAF Lines")) & "|" & oView.GetRowCellDisplayText(iRow, oView.Columns("GAF Lines vs TAP")))
+                              oSeen.Add(Ui.CellBackColor(f.gcComparison, "GAF Lines vs TAP", iRow).Name & "|" & Ui.CellBackColor(f.gcComparison, "GAF Lines vs TAP", 0).Name)
                               Ui.MouseDownOnCell(f.gcComparison, "From GAF Lines", iRow)
                           End Sub)
-        Assert.Equal({"2,000.00|-400.00", "6a). Total Value of Standard Rated Acquisition|2,000.00|TX", "TX|3|1,000.00"}, oSeen)
+        Assert.Equal({"2,000.00|-400.00", "Pink|Window", "6a). Total Value of Standard Rated Acquisition|2,000.00|TX", "TX|3|1,000.00"}, oSeen)
         Assert.Equal(4, Ui.ReadXlsx(cFile).Count)
         Assert.Contains("Export Done!", oUi.Messages.Last)
     End Sub
@@ -138,6 +139,9 @@ Public Class BatchReviewTests
         oUi.OnForm(Of frmDoubleEntry)(Sub(f)
                                           Dim oResult = f.pgcView.Result
                                           oSeen.Add(oResult.Rows.Count & "|" & oResult.Rows(0)("Supplier Name").ToString & "|" & oResult.Rows(0)("Grand Total | Debit").ToString)
+                                          f.txtInvoiceNo.Text = "pi-001"
+                                          f.btnApplyFilter.PerformClick()
+                                          oSeen.Add(f.pgcView.Result.Rows.Count.ToString)
                                           f.txtInvoiceNo.Text = "none"
                                           f.btnApplyFilter.PerformClick()
                                           oSeen.Add(f.pgcView.Result.Rows.Count.ToString)
@@ -145,7 +149,7 @@ Public Class BatchReviewTests
                                           f.Close()
                                       End Sub)
         Open(oUi, iBatch, Sub(f) Ui.Click(f.hlcMatchInvoiceLedgerPurchase))
-        Assert.Equal({"1|Supplier One|2,000.00", "0"}, oSeen)
+        Assert.Equal({"1|Supplier One|2,000.00", "1", "0"}, oSeen)
         Assert.Single(Ui.ReadXlsx(cFile))
     End Sub
 

@@ -88,6 +88,15 @@ Public Class SettingsTests
         Assert.True(bShown)
         Assert.StartsWith("Save Done!", oUi.Messages.Single)
         Assert.False(bImport)
+        Assert.Empty(GafImportTests.Import(False, GafFiles.Write("v2.txt", GafFiles.Version2), Nothing).Messages)
+        Assert.Equal(0L, Db.Scalar("SELECT COUNT(*) FROM tap_returns"))
+        Assert.Equal(1L, Db.Scalar("SELECT COUNT(*) FROM batch_files"))
+    End Sub
+
+    <Fact>
+    Public Sub LicenceCheck_GrantsNothing_WhenTheServerRefusesOrCannotBeReached()
+        Assert.Equal(0, ValidateSageProductLicense(True, Nothing, Nothing))
+        Assert.Equal(-1, ValidateSageProductLicense(False, "127.0.0.1", "1"))
     End Sub
 
 End Class

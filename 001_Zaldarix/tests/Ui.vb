@@ -90,6 +90,15 @@ Friend Class Ui
         GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oGrid, {oArgs})
     End Sub
 
+    ''' <summary>The colour the grid paints a cell with, after the view's RowCellStyle.</summary>
+    Public Shared Function CellBackColor(aGrid As DevExpress.XtraGrid.GridControl, aFieldName As String, aRow As Integer) As Color
+        Dim oGrid = aGrid.Controls.OfType(Of DataGridView).Single
+        Dim oCell = oGrid.Rows(aRow).Cells(aFieldName)
+        Dim oArgs As Object() = {oCell.Value, aRow, oCell.InheritedStyle.Clone, Nothing, Nothing, DataGridViewDataErrorContexts.Display}
+        GetType(DataGridViewCell).GetMethod("GetFormattedValue", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oCell, oArgs)
+        Return DirectCast(oArgs(2), DataGridViewCellStyle).BackColor
+    End Function
+
     ''' <summary>The rows an exported .xlsx file holds below its header, as text.</summary>
     Public Shared Function ReadXlsx(aPath As String) As List(Of String)
         Using oBook As New ClosedXML.Excel.XLWorkbook(aPath)

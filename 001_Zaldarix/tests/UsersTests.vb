@@ -11,8 +11,11 @@ Public Class UsersTests
             Sub(f)
                 If Not f.txtOldPassword.Visible Then
                     f.btnSave.PerformClick()
-                    f.txtUserName.Text = "clerk"
+                    f.txtUserName.Text = "admin"
                     f.txtNewPassword.Text = "one"
+                    f.txtReTypeNewPassword.Text = "one"
+                    f.btnSave.PerformClick()
+                    f.txtUserName.Text = "clerk"
                     f.txtReTypeNewPassword.Text = "two"
                     f.btnSave.PerformClick()
                     f.txtReTypeNewPassword.Text = "one"
@@ -44,7 +47,8 @@ Public Class UsersTests
         oUi.Run(Sub() Form_Init(oList, True))
 
         Assert.Equal({"1 user(s) found in the database.", "1 user(s) found in the database.|clerk", "clerk|admin|True", "0 user(s) found in the database."}, oSeen)
-        Assert.Equal({"Unknown User Name!", "Unmatched New Password Detected!", "Create New User Record Now?", "Create New User Done!",
+        Assert.Contains("Unexpected Error!: The user name is already taken.", oUi.Messages)
+        Assert.Equal({"Unknown User Name!", "Create New User Record Now?", "Unexpected Error!", "Unmatched New Password Detected!", "Create New User Record Now?", "Create New User Done!",
                       "Unknown Old Password!", "Update User Record Now?", "Unexpected Error!", "Update User Record Now?", "Update User Done!",
                       "Delete User Record Now?", "Delete User Done!"},
                      oUi.Messages.Select(Function(m) m.Substring(0, m.IndexOf(": "))))
