@@ -43,7 +43,7 @@ namespace DevExpress.XtraPivotGrid
         public void AddRange(PivotGridField[] fields)
         {
             base.AddRange(fields);
-            _owner.Refresh();
+            _owner.RefreshData();
         }
     }
 
@@ -57,7 +57,7 @@ namespace DevExpress.XtraPivotGrid
         public string CriteriaString
         {
             get { return _criteria; }
-            set { _criteria = value; _owner.Refresh(); }
+            set { _criteria = value; _owner.RefreshData(); }
         }
     }
 
@@ -91,14 +91,13 @@ namespace DevExpress.XtraPivotGrid
         public object DataSource
         {
             get { return _source; }
-            set { _source = value as DataTable; Refresh(); }
+            set { _source = value as DataTable; RefreshData(); }
         }
 
-        public override void Refresh()
+        internal void RefreshData()
         {
             Result = Build();
             _grid.DataSource = Result;
-            base.Refresh();
         }
 
         private DataTable Build()
