@@ -16,10 +16,7 @@ using DevExpress.XtraGrid.Views.Grid.ViewInfo;
 
 namespace DevExpress.XtraGrid
 {
-    public class ViewCollection : List<BaseView>
-    {
-        public void AddRange(BaseView[] views) { base.AddRange(views); }
-    }
+    public class ViewCollection : List<BaseView> { }
 
     public class GridControl : UserControl, ISupportInitialize
     {
