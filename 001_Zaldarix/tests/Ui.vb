@@ -14,21 +14,6 @@ Friend Class Ui
     Private ReadOnly _Handlers As New Dictionary(Of Type, Action(Of Form))
     Private ReadOnly _Seen As New HashSet(Of Form)
 
-    ''' <summary>
-    ''' The program reads its settings beside its exe (Application.StartupPath), which under the
-    ''' test host is the host's folder: the files the build put beside the tests are laid there.
-    ''' </summary>
-    Shared Sub New()
-        Dim cFrom As String = AppDomain.CurrentDomain.BaseDirectory
-        For Each cFile In {"config.xml", "license.xml", "Zaldarix.sql", "download-images-backup/image_list.txt",
-                           "download-images-backup/picture_a.jpg", "download-images-backup/picture_b.jpg", "download-images-backup/picture_c.jpg"}
-            Dim cTo As String = IO.Path.Combine(Application.StartupPath, cFile)
-            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(cTo))
-            IO.File.Copy(IO.Path.Combine(cFrom, cFile), cTo, True)
-        Next
-        IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, "download-images"))
-    End Sub
-
     ''' <summary>Answers the next message boxes in turn (then OK, or Yes for a question).</summary>
     Public Function Answer(ParamArray aResults As DialogResult()) As Ui
         For Each r In aResults
