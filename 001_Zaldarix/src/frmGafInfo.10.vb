@@ -118,6 +118,7 @@ Partial Public Class frmGafInfo
                 ProgressUI(True, 0, 0, String.Empty, String.Empty)
                 pbReadFile.Visible = False
                 btnExport.Visible = False
+                pnlTapHidden.Visible = False
             Case 1
                 gbGafFileTypeOptions.Enabled = True
                 gbSelectFile.Enabled = True
@@ -200,6 +201,9 @@ Partial Public Class frmGafInfo
                     pDs = New rennoVex.GstDiagnosticToolBatchFiles With {.RowId = aFileId}.GetComparisonResults(aCnn).Copy
                 Case gcProblemSummary.Name
                     pDs = New rennoVex.BatchFileErrors With {.BatchFileId = aFileId}.GetProblemSummary(aCnn).Copy
+                    If lblProblemSummary.Tag Is Nothing Then lblProblemSummary.Tag = lblProblemSummary.Text
+                    Dim oProblems As Object = pDs.Tables(0).Compute("SUM([Incident Count])", String.Empty)
+                    lblProblemSummary.Text = String.Format(CStr(lblProblemSummary.Tag), If(IsDBNull(oProblems), 0, oProblems))
                 Case gcProblemDetails.Name
                     pDs = New rennoVex.BatchFileErrors With {.BatchFileId = aFileId, .ErrorDescription = aKey}.GetProblemDetails(aCnn).Copy
                 Case gcCompany.Name

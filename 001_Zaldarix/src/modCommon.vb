@@ -198,6 +198,7 @@ Public Module modCommon
     Public Sub DataGridView_Initialize(ByRef aDataGridView As DataGridView, ByRef aDS As DataSet)
         With aDataGridView
             .AutoGenerateColumns = False
+            .AllowUserToAddRows = False
             .DataSource = Nothing
             .Columns.Clear()
             For Each oColumn As DataColumn In aDS.Tables(0).Columns

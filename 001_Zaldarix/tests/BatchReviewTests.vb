@@ -31,7 +31,9 @@ Public Class BatchReviewTests
              Sub(f)
                  For Each oTab In {f.tpRowCompany, f.tpRowPurchase, f.tpRowSupply, f.tpRowLedger, f.tpRowFooter, f.tpTapReturns, f.tpProblemSummary}
                      f.tcGafInfo.SelectedTab = oTab
+                     If oTab Is f.tpTapReturns Then oCounts.Add("TAP shows " & f.pnlTapReturns02.Visible & "|" & f.pnlTapHidden.Visible)
                  Next
+                 oCounts.Add(f.lblProblemSummary.Text.Split("."c)(0))
                  f.tcGafInfo.SelectedTab = f.tpRowPurchase
                  f.btnExport.PerformClick()
                  For Each oView In {f.gvCompany, f.gvPurchase, f.gvSupply, f.gvLedger, f.gvFooter, f.gvTapReturns01, f.gvTapReturns02, f.gvTapHidden}
@@ -45,7 +47,7 @@ Public Class BatchReviewTests
                  oCounts.Add(f.tcGafInfo.SelectedTab.Name & "=" & f.gvProblemDetails.RowCount)
                  cLine = f.gvProblemDetails.GetRowCellValue(0, "Line").ToString
              End Sub)
-        Assert.Equal({"gvCompany=1", "gvPurchase=4", "gvSupply=3", "gvLedger=2", "gvFooter=1", "gvTapReturns01=1", "gvTapReturns02=1", "gvTapHidden=1",
+        Assert.Equal({"TAP shows True|False", "We have found " & Db.Scalar("SELECT COUNT(*) FROM batch_file_errors WHERE batchFileId = @p0", iBatch).ToString & " problems in your GAF files", "gvCompany=1", "gvPurchase=4", "gvSupply=3", "gvLedger=2", "gvFooter=1", "gvTapReturns01=1", "gvTapReturns02=1", "gvTapHidden=1",
                       "tpProblemDetails=1"}, oCounts)
         Assert.Equal("X|unknown|", cLine)
         Assert.Equal(5, Ui.ReadXlsx(cFile).Count)

@@ -16,7 +16,7 @@ Public Class GafListTests
         oUi.OnForm(Of frmGafList)(
             Sub(f)
                 Dim oRow = Function() String.Join("|", f.dgvGAFs.Rows(0).Cells.Cast(Of DataGridViewCell).Where(Function(c) c.OwningColumn.Visible AndAlso c.ColumnIndex <> 5).Select(Function(c) c.FormattedValue.ToString))
-                oSeen.Add(f.lblRecordCount.Text & "|" & String.Join(",", f.dgvGAFs.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText)))
+                oSeen.Add(f.lblRecordCount.Text & "|" & f.dgvGAFs.Rows.Count & "|" & String.Join(",", f.dgvGAFs.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText)))
                 f.txtCompanyName.Text = "beta"
                 f.btnRefresh.PerformClick()
                 oSeen.Add(f.lblRecordCount.Text & "|" & oRow())
@@ -32,7 +32,7 @@ Public Class GafListTests
         oUi.Run(Sub() Form_Init(oList, True))
 
         Dim iProblems = Db.Scalar("SELECT errCount FROM batch_files WHERE fileName = 'acme''s v1.txt'")
-        Assert.Equal({"2 file(s) found in the database.|File Name,File Version,Software Version,Company Name,Import At,Problem Count",
+        Assert.Equal({"2 file(s) found in the database.|2|File Name,File Version,Software Version,Company Name,Import At,Problem Count",
                       "1 file(s) found in the database.|v2.txt|2.0|BetaLedger 2.1|Beta Trading|0",
                       "1 file(s) found in the database.|acme's v1.txt|1.0|AcmeBooks 9.9|Acme Sdn Bhd|" & iProblems.ToString}, oSeen)
         Assert.False(bOpened)

@@ -34,7 +34,7 @@ Public Class UsersTests
             End Sub)
         oUi.OnForm(Of frmUsersList)(
             Sub(f)
-                oSeen.Add(f.lblRecordCount.Text)
+                oSeen.Add(f.lblRecordCount.Text & "|" & f.dgvUsers.Rows.Count)
                 f.btnNew.PerformClick()
                 f.txtUserName.Text = "cle"
                 f.btnRefresh.PerformClick()
@@ -46,7 +46,7 @@ Public Class UsersTests
         Dim oList As frmUsersList = Nothing
         oUi.Run(Sub() Form_Init(oList, True))
 
-        Assert.Equal({"1 user(s) found in the database.", "1 user(s) found in the database.|clerk", "clerk|admin|True", "0 user(s) found in the database."}, oSeen)
+        Assert.Equal({"1 user(s) found in the database.|1", "1 user(s) found in the database.|clerk", "clerk|admin|True", "0 user(s) found in the database."}, oSeen)
         Assert.Contains("Unexpected Error!: The user name is already taken.", oUi.Messages)
         Assert.Equal({"Unknown User Name!", "Create New User Record Now?", "Unexpected Error!", "Unmatched New Password Detected!", "Create New User Record Now?", "Create New User Done!",
                       "Unknown Old Password!", "Update User Record Now?", "Unexpected Error!", "Update User Record Now?", "Update User Done!",
