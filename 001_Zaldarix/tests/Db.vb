@@ -16,22 +16,6 @@ Friend Module Db
         MysqlConnection_Dispose(oCnn)
     End Sub
 
-    ''' <summary>
-    ''' The program reads its settings and script beside its exe (Application.StartupPath), which under
-    ''' the test host is the host's folder: the files the build put beside the tests are laid there
-    ''' before any test runs (ProgramFilesFramework).
-    ''' </summary>
-    Friend Sub LayOutProgramFiles()
-        Dim cFrom As String = AppDomain.CurrentDomain.BaseDirectory
-        For Each cFile In {"config.xml", "license.xml", "Zaldarix.sql", "download-images-backup/image_list.txt",
-                           "download-images-backup/picture_a.jpg", "download-images-backup/picture_b.jpg", "download-images-backup/picture_c.jpg"}
-            Dim cTo As String = IO.Path.Combine(Application.StartupPath, cFile)
-            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(cTo))
-            IO.File.Copy(IO.Path.Combine(cFrom, cFile), cTo, True)
-        Next
-        IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, "download-images"))
-    End Sub
-
     ''' <summary>The first value the query gives (its parameters as @p0, @p1, ...).</summary>
     Friend Function Scalar(aSql As String, ParamArray aValues As Object()) As Object
         Using oCnn As New MySqlConnection(ServerString & "Database=sagegdt;"), oCmd As New MySqlCommand(aSql, oCnn)
