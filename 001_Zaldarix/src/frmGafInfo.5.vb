@@ -179,6 +179,8 @@ Partial Public Class frmGafInfo
 
                     'Update BatchFile as most of the required information should have been updated accordingly...
                     UpdateBatchFile(aCnn, aTrxns, 3, l_BatchFileId, 0, 0, l_ErrLineCount)
+                    ' The whole file is read, so a problem on its last line does not fail the import.
+                    l_Message = l_BatchFileId.ToString
                 Else
                     ' This branch is reached when CreateBatchFile returned a number that is zero
                     ' or negative.

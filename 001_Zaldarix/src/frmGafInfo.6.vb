@@ -489,6 +489,7 @@ Partial Public Class frmGafInfo
                     ' the total problem count, and problems never stop the read.
                     ScreenInit(1)
                     UpdateBatchFile(aCnn, aTrxns, 3, cBatchFileId, 0, 0, cProblemCount)
+                    cResult = cBatchFileId.ToString
                 Else
                     ' The numeric id was zero or less. This message replaces cResult, so it is
                     ' what is returned below.
@@ -497,10 +498,8 @@ Partial Public Class frmGafInfo
                     cResult &= "Please report this issue to support@gafvendor.example with the affected file."
                 End If
             End If
-            ' cResult holds whatever the last line read left in it: a capture result, a problem
-            ' message, or the earlier value when that line was a first header. The batch id is
-            ' returned only when this is numeric. A blank, duplicate or failing last line makes
-            ' the function return that message even though the batch was filled.
+            ' cResult holds the batch id once the whole file is read, or the message of a failed
+            ' create. The batch id is returned only when this is numeric.
             If IsNumeric(cResult) Then
                 Return cBatchFileId.ToString 'Return masterfile Batch ID
             Else

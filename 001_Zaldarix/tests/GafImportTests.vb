@@ -27,7 +27,8 @@ Public Class GafImportTests
         Db.Reset()
         Db.SignIn("admin")
         Dim cShown As String = Nothing
-        Dim oUi = Import(True, GafFiles.Write("v1.txt", GafFiles.Version1), GafFiles.Write("tap.txt", GafFiles.Tap),
+        ' The last line is faulty too: the import still takes the whole file.
+        Dim oUi = Import(True, GafFiles.Write("v1.txt", GafFiles.Version1.Concat({"X|last|"}).ToArray), GafFiles.Write("tap.txt", GafFiles.Tap),
                          Sub(f) cShown = f.txtGafFile.Text & "|" & f.txtTapFile.Text & "|" & f.gvComparison.RowCount & "|" & f.tcGafInfo.SelectedTab.Name)
         Assert.Empty(oUi.Messages)
         Assert.Equal("v1.txt|tap.txt|15|tpResultComparisons", cShown)
@@ -45,7 +46,7 @@ Public Class GafImportTests
         For Each cProblem In {"Purchase Invoice Date must be a valid date value.", "Purchase Value In MYR must be a valid numeric value.",
                               "Line 6: There are 3 columns detected in this record line. Expected number of columns should be 14.",
                               "Line 7: Record line should not be empty.", "Line 11: Data type Company is detected for more than one time.",
-                              "Line 12: Unknown record type detected."}
+                              "Line 12: Unknown record type detected.", "Line 16: Unknown record type detected."}
             Assert.Equal(1L, Db.Scalar("SELECT COUNT(*) FROM batch_file_errors WHERE batchFileId = @p0 AND errDesc = @p1", iBatch, cProblem))
         Next
         Assert.Equal("PI-002", Db.Scalar("SELECT refNo FROM batch_file_errors WHERE errDesc LIKE 'Purchase Invoice Date%'"))
@@ -54,7 +55,7 @@ Public Class GafImportTests
     End Sub
 
     <Fact>
-    Public Sub ImportVersion2_WithoutFaults_StoresEveryLineAndNoProblem()
+    Public Sub ImportVersion2_StoresEveryLine_AndAFaultyLastLineIsAProblemNotAFailedImport()
         Db.Reset()
         Db.SignIn("admin")
         Dim oUi = Import(False, GafFiles.Write("v2.txt", GafFiles.Version2), GafFiles.Write("tap.txt", GafFiles.Tap))
@@ -65,6 +66,11 @@ Public Class GafImportTests
         Assert.Equal("Profit and Loss", Db.Scalar("SELECT acctType FROM gaf_ledger WHERE batchFileId = @p0 LIMIT 1", iBatch))
         Assert.Equal(1L, Db.Scalar("SELECT COUNT(*) FROM gaf_footer WHERE batchFileId = @p0", iBatch))
         Assert.Equal(0, CInt(Db.Scalar("SELECT errCount FROM batch_files WHERE rowId = @p0", iBatch)))
+
+        ' An empty last line is a problem, not a failed import.
+        oUi = Import(False, GafFiles.Write("v2.txt", GafFiles.Version2.Concat({""}).ToArray), GafFiles.Write("tap.txt", GafFiles.Tap))
+        Assert.Empty(oUi.Messages)
+        Assert.Equal("Line 12: Record line should not be empty.", Db.Scalar("SELECT GROUP_CONCAT(errDesc) FROM batch_file_errors WHERE batchFileId = @p0", LastBatchId()))
     End Sub
 
     <Fact>
