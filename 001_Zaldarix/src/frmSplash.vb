@@ -81,8 +81,9 @@ Public Class frmSplash
             Do While sr.Peek() <> -1
                 Application.DoEvents()
                 fields = sr.ReadLine.Split(","c)
-                webImage = "http://downloads.example/images/" + fields.GetValue(0).ToString
-                localImage = Application.StartupPath + "\download-images\" + fields.GetValue(0).ToString
+                webImage = "https://downloads.example/images/" + fields.GetValue(0).ToString
+                ' Only the entry's file name is used, so a download always lands in download-images.
+                localImage = Application.StartupPath + "\download-images\" + Path.GetFileName(fields.GetValue(0).ToString.Replace("\"c, "/"c))
                 If (File.Exists(localImage)) Then
                     File.Delete(localImage)
                 End If
@@ -120,7 +121,7 @@ Public Class frmSplash
             localImagePath = Application.StartupPath + "\download-images\"
             localImage = "image_list.txt"
             ' URL path where the file is located.
-            webImage = "http://downloads.example/images/" + localImage
+            webImage = "https://downloads.example/images/" + localImage
             If (File.Exists(localImagePath + localImage)) Then
                 File.Delete(localImagePath + localImage)
             End If
