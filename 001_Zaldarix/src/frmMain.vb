@@ -214,21 +214,24 @@ Public Class frmMain
             ' With no entries the box keeps no image and Tag stays Nothing.
             If _BannerImageList Is Nothing OrElse _BannerImageList.Count = 0 Then Exit Sub
 
-            ' Show the current entry, then advance with wrap-around. With 3 images, ticks show 0,
-            ' 1, 2, 0, and so on.
-            With _BannerImageList.Item(_CurrentImageId)
-                pbBanner.SizeMode = PictureBoxSizeMode.StretchImage
-                ' PictureBox_Click reads the url back from Tag.
-                pbBanner.Tag = .URL
-                pbBanner.Image = New Drawing.Bitmap(.FileName)
-                pbBanner.ImageLocation = .FileName
-            End With
+            ' Take the current entry and advance with wrap-around before showing it, so an entry
+            ' whose picture cannot be loaded is passed over on the next tick. With 3 images,
+            ' ticks show 0, 1, 2, 0, and so on.
+            Dim oBanner As BannerImages = _BannerImageList.Item(_CurrentImageId)
 
             _CurrentImageId += 1
 
             If _CurrentImageId >= _BannerImageList.Count Then
                 _CurrentImageId = 0
             End If
+
+            With oBanner
+                pbBanner.SizeMode = PictureBoxSizeMode.StretchImage
+                ' PictureBox_Click reads the url back from Tag.
+                pbBanner.Tag = .URL
+                pbBanner.Image = New Drawing.Bitmap(.FileName)
+                pbBanner.ImageLocation = .FileName
+            End With
         Catch ex As Exception
             Throw New Exception(ex.Message, ex.InnerException)
         End Try
