@@ -198,14 +198,13 @@ Partial Public Class frmGafInfo
                             .DisplayFormat.FormatString = "{0:n2}"
                         End With
 
-                        ' The footer figure here is the total of every row's running balance, not
-                        ' the last row's balance. For example, rows of 100.00 and 150.00 show
-                        ' 250.00.
+                        ' Each row already holds the balance so far, so a total of the rows means
+                        ' nothing: this column has no footer figure.
                         With .Columns("Running Balance")
                             .AppearanceCell.TextOptions.HAlignment = DevExpress.Utils.HorzAlignment.Far
                             .BestFit()
                             .SummaryItem.DisplayFormat = "{0:n2}"
-                            .SummaryItem.SummaryType = DevExpress.Data.SummaryItemType.Sum
+                            .SummaryItem.SummaryType = DevExpress.Data.SummaryItemType.None
                             .DisplayFormat.FormatType = DevExpress.Utils.FormatType.Numeric
                             .DisplayFormat.FormatString = "{0:n2}"
                         End With
