@@ -262,9 +262,10 @@ Partial Public Class frmGafInfo
     Private Sub GridView_FocusedRowChanged(ByVal sender As System.Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs)
         Dim strProcName As String = "GridView_FocusedRowChanged"
         Try
-            ' A focus change reuses the click logic. GridView_Click finds the row from the current
-            ' mouse position, not from the focused row handle.
-            GridView_Click(sender, e)
+            ' A focus change, by mouse or by keys, shows the newly focused row's line.
+            With CType(sender, DevExpress.XtraGrid.Views.Grid.GridView)
+                If .Name = gvProblemDetails.Name AndAlso e.FocusedRowHandle >= 0 Then txtLine.Text = .GetRowCellValue(e.FocusedRowHandle, "Line").ToString
+            End With
         Catch ex As Exception
             Call Show_ErrorMessage(_ModuleName, strProcName, ex, False)
         Finally
