@@ -59,7 +59,7 @@ Partial Public Class frmGafInfo
             ' mNumColumns is the highest index, not the count. A line of 25 fields (indices 0 to
             ' 24) gives Length 25, and 25 - 1 = 24 passes. A line of 24 or 26 fields takes the
             ' Else branch: nothing is logged, aErrCount is not changed and nothing is saved, and
-            ' the message reports the field count minus one.
+            ' the message reports the field count against the 25 expected.
             If mArr.Length - 1 = mNumColumns Then
                 'OK we should have number of columns as expected.
 
@@ -366,7 +366,7 @@ Partial Public Class frmGafInfo
 
             Else
                 'in valid line input...'
-                mBuildReason = String.Format("Line {0}: There are {1} columns detected in this record line. Expected number of columns should be {2}.", aLineNo, mArr.Length - 1, mNumColumns)
+                mBuildReason = String.Format("Line {0}: There are {1} columns detected in this record line. Expected number of columns should be {2}.", aLineNo, mArr.Length, mNumColumns + 1)
             End If
             ' On the matching path this is the result of TapReturnInsert, which replaced every
             ' per-field message built above. Field errors reach the batch only through
@@ -401,10 +401,9 @@ Partial Public Class frmGafInfo
         Try
 
             mInputFormat = "dd/MM/yyyy"
-            ' The provider is Nothing, so the current culture applies. The "/" in the format
-            ' stands for that culture's date separator, so where the separator is not "/" a
-            ' slash-separated date fails.
-            DateTime.ParseExact(aDate, mInputFormat, Nothing)
+            ' The invariant culture makes the "/" in the format a slash, whatever the user's
+            ' date separator.
+            DateTime.ParseExact(aDate, mInputFormat, Globalization.CultureInfo.InvariantCulture)
             Return True
 
         Catch ex As Exception
