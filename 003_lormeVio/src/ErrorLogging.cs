@@ -12,35 +12,35 @@ namespace lormeVio
         public void WriteErrorLog(string aModuleName, string aObjectName, string aVersionNumber, Exception oEx)
         {
             string sPath = null;
-            string aDateTime = null;
+            string sLogEntry = null;
             StreamWriter oStream = null;
 
             try
             {
-                sPath = AppDomain.CurrentDomain.BaseDirectory.ToString();
+                sPath = AppDomain.CurrentDomain.BaseDirectory;
                 sPath = sPath + "Error Logs\\";
                 if (!Directory.Exists(sPath)) { Directory.CreateDirectory(sPath); }
 
                 // The hh pattern is a 12-hour clock, so the tt marker is what tells morning from
                 // afternoon.
-                aDateTime = "Exception Date Time: " + DateTime.Now.ToString("yyyy-MM-dd, hh:mm:ss tt") + "\r\n";
-                aDateTime = aDateTime + "Version Number: " + aVersionNumber + "\r\n";
-                aDateTime = aDateTime + "Module: " + aModuleName + "\r\n";
-                aDateTime = aDateTime + "Object: " + aObjectName + "\r\n";
-                aDateTime = aDateTime + "Exception: " + oEx.Message + "\r\n";
+                sLogEntry = "Exception Date Time: " + DateTime.Now.ToString("yyyy-MM-dd, hh:mm:ss tt") + "\r\n";
+                sLogEntry = sLogEntry + "Version Number: " + aVersionNumber + "\r\n";
+                sLogEntry = sLogEntry + "Module: " + aModuleName + "\r\n";
+                sLogEntry = sLogEntry + "Object: " + aObjectName + "\r\n";
+                sLogEntry = sLogEntry + "Exception: " + oEx.Message + "\r\n";
 
                 if (oEx.InnerException != null)
                 {
-                    aDateTime = aDateTime + "Inner Exception: " + oEx.InnerException.Message + "\r\n";
+                    sLogEntry = sLogEntry + "Inner Exception: " + oEx.InnerException.Message + "\r\n";
                 }
                 // Two line breaks end the entry; WriteLine adds a third, leaving a blank gap
                 // between entries.
-                aDateTime = aDateTime + "Stack Trace: " + oEx.StackTrace + "\r\n\r\n";
+                sLogEntry = sLogEntry + "Stack Trace: " + oEx.StackTrace + "\r\n\r\n";
 
                 // The file name comes from the current date, so entries roll into a new file each
                 // day; true appends.
                 oStream = new StreamWriter(sPath + "\\" + "Error-" + DateTime.Now.ToString("yyyy-MM-dd") + ".log", true);
-                oStream.WriteLine(aDateTime);
+                oStream.WriteLine(sLogEntry);
             }
             catch (Exception ex)
             {
@@ -51,7 +51,7 @@ namespace lormeVio
             finally
             {
                 sPath = null;
-                aDateTime = null;
+                sLogEntry = null;
                 if (oStream != null)
                 {
                     oStream.Close();

@@ -11,24 +11,24 @@ namespace lormeVio
         public void WriteTrxnLog(string aMessage, string aVersionNumber, string aActionType)
         {
             string sPath = null;
-            string aDateTime = null;
+            string sLogEntry = null;
             StreamWriter oStream = null;
 
             try
             {
-                sPath = AppDomain.CurrentDomain.BaseDirectory.ToString();
+                sPath = AppDomain.CurrentDomain.BaseDirectory;
                 sPath = sPath + "\\Transaction Logs\\";
                 if (!Directory.Exists(sPath)) { Directory.CreateDirectory(sPath); }
 
-                aDateTime = "Date Time: " + DateTime.Now.ToString("yyyy-MM-dd, hh:mm:ss tt") + "\r\n";
-                aDateTime = aDateTime + "Version Number: " + aVersionNumber + "\r\n";
-                aDateTime = aDateTime + "Action Type: " + aActionType + "\r\n";
-                aDateTime = aDateTime + "Message: " + aMessage + "\r\n\r\n";
+                sLogEntry = "Date Time: " + DateTime.Now.ToString("yyyy-MM-dd, hh:mm:ss tt") + "\r\n";
+                sLogEntry = sLogEntry + "Version Number: " + aVersionNumber + "\r\n";
+                sLogEntry = sLogEntry + "Action Type: " + aActionType + "\r\n";
+                sLogEntry = sLogEntry + "Message: " + aMessage + "\r\n\r\n";
 
                 // Case and outer spaces are dropped from the type, so "login " and "LOGIN" share
                 // one file; a null aActionType throws here.
                 oStream = new StreamWriter(sPath + "\\" + "Transaction-" + aActionType.ToUpper().Trim() + ".log", true);
-                oStream.WriteLine(aDateTime);
+                oStream.WriteLine(sLogEntry);
             }
             catch (Exception ex)
             {
@@ -39,7 +39,7 @@ namespace lormeVio
             finally
             {
                 sPath = null;
-                aDateTime = null;
+                sLogEntry = null;
                 if (oStream != null)
                 {
                     oStream.Close();
