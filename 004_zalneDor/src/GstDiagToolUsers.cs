@@ -1,4 +1,3 @@
-using MySql.Data;
 using System;
 using System.Data;
 using MySql.Data.MySqlClient;
@@ -134,31 +133,31 @@ namespace zalneDor
         {
             get
             {
-                return _LicenseNo;
+                return _LicenseNumber;
             }
             set
             {
-                _LicenseNo = value;
+                _LicenseNumber = value;
             }
         }
-        private string _LicenseNo;
+        private string _LicenseNumber;
 
         public DateTime LogInDateTime
         {
             get
             {
-                return _LoginDT;
+                return _LogInDateTime;
             }
             set
             {
-                _LoginDT = value;
+                _LogInDateTime = value;
             }
         }
         /// <summary>
         /// These fields default to the local time at construction, not at use. They stay at that
         /// value unless the properties are set.
         /// </summary>
-        private DateTime _LoginDT = DateTime.Now;
+        private DateTime _LogInDateTime = DateTime.Now;
 
         public DateTime SageCoverExpiryDate
         {
@@ -248,7 +247,7 @@ namespace zalneDor
             MySqlCommand oCmd = null;
             MySqlDataAdapter oDA = null;
             DataSet oDS = null;
-            string lot_id = null;
+            string sResult = null;
 
             try
             {
@@ -274,10 +273,10 @@ namespace zalneDor
                     // Only the first cell of the first row of the first result table is read. If
                     // that table has no rows, Rows[0] throws, and the catch below rethrows the
                     // error. A result with no tables returns null.
-                    lot_id = oDS.Tables[0].Rows[0][0].ToString();
+                    sResult = oDS.Tables[0].Rows[0][0].ToString();
                 }
 
-                return lot_id;
+                return sResult;
             }
             catch (Exception ex)
             {
@@ -289,7 +288,7 @@ namespace zalneDor
             finally
             {
                 // This clears only the local variable. The string has already been returned.
-                lot_id = null;
+                sResult = null;
                 DataSet_Dispose(ref oDS);
                 MySqlDataAdapter_Dispose(ref oDA);
                 MySqlCommand_Dispose(ref oCmd);
@@ -308,7 +307,7 @@ namespace zalneDor
             MySqlCommand oCmd = null;
             MySqlDataAdapter oDA = null;
             DataSet oDS = null;
-            string lot_id = null;
+            string sResult = null;
 
             try
             {
@@ -325,10 +324,10 @@ namespace zalneDor
 
                 if (oDS.Tables.Count > 0)
                 {
-                    lot_id = oDS.Tables[0].Rows[0][0].ToString();
+                    sResult = oDS.Tables[0].Rows[0][0].ToString();
                 }
 
-                return lot_id;
+                return sResult;
             }
             catch (Exception ex)
             {
@@ -336,7 +335,7 @@ namespace zalneDor
             }
             finally
             {
-                lot_id = null;
+                sResult = null;
                 DataSet_Dispose(ref oDS);
                 MySqlDataAdapter_Dispose(ref oDA);
                 MySqlCommand_Dispose(ref oCmd);
