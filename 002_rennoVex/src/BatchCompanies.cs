@@ -1,12 +1,6 @@
 using System;
 using System.Data;
-using System.Security.Cryptography;
-using System.Security.Principal;
-using System.Net.NetworkInformation;
-using System.Net.Sockets;
 using MySql.Data.MySqlClient;
-using MySql.Data.Types;
-using System.Data.Common;
 
 namespace rennoVex
 {

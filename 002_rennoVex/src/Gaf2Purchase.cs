@@ -162,7 +162,7 @@ namespace rennoVex
             MySqlCommand oCmd = null;
             MySqlDataAdapter oDA = null;
             DataSet oDS = null;
-            string iRowId = null;
+            string sRowId = null;
 
             try
             {
@@ -204,10 +204,10 @@ namespace rennoVex
                 // throw, and the call then fails through the catch.
                 if (oDS.Tables.Count > 0)
                 {
-                    iRowId = oDS.Tables[0].Rows[0][0].ToString();
+                    sRowId = oDS.Tables[0].Rows[0][0].ToString();
                 }
 
-                return iRowId;
+                return sRowId;
             }
             catch (Exception ex)
             {
@@ -216,7 +216,7 @@ namespace rennoVex
             finally
             {
                 // Does not change the value being returned.
-                iRowId = null;
+                sRowId = null;
                 DataSet_Dispose(ref oDS);
                 MySqlDataAdapter_Dispose(ref oDA);
                 MySqlCommand_Dispose(ref oCmd);

@@ -142,7 +142,7 @@ namespace rennoVex
             MySqlCommand oCmd = null;
             MySqlDataAdapter oDA = null;
             DataSet oDS = null;
-            string iRowId = null;
+            string sRowId = null;
 
             try
             {
@@ -172,10 +172,10 @@ namespace rennoVex
                 // table has no rows, Rows[0] throws and the exception goes to the catch below.
                 if (oDS.Tables.Count > 0)
                 {
-                    iRowId = oDS.Tables[0].Rows[0][0].ToString();
+                    sRowId = oDS.Tables[0].Rows[0][0].ToString();
                 }
 
-                return iRowId;
+                return sRowId;
             }
             catch (Exception ex)
             {
@@ -184,7 +184,7 @@ namespace rennoVex
             finally
             {
                 // Clearing the local here does not change the value already being returned.
-                iRowId = null;
+                sRowId = null;
                 DataSet_Dispose(ref oDS);
                 MySqlDataAdapter_Dispose(ref oDA);
                 MySqlCommand_Dispose(ref oCmd);

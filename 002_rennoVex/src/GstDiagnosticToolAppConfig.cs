@@ -118,13 +118,11 @@ namespace rennoVex
             {
                 // The transaction passed in must belong to oCnn.
                 oCmd = new MySqlCommand("AppConfigInsertUpdate", oCnn, oTrxn);
-                {
-                    oCmd.CommandType = CommandType.StoredProcedure;
-                    oCmd.Parameters.AddWithValue("@aAppKey", _AppKey);
-                    oCmd.Parameters.AddWithValue("@aAppValue", _AppVal);
-                    oCmd.Parameters.AddWithValue("@aUserId", _UserId);
+                oCmd.CommandType = CommandType.StoredProcedure;
+                oCmd.Parameters.AddWithValue("@aAppKey", _AppKey);
+                oCmd.Parameters.AddWithValue("@aAppValue", _AppVal);
+                oCmd.Parameters.AddWithValue("@aUserId", _UserId);
 
-                }
                 oDA = new MySqlDataAdapter();
                 oDS = new DataSet();
                 oDA.SelectCommand = oCmd;
@@ -158,11 +156,9 @@ namespace rennoVex
             try
             {
                 oCmd = new MySqlCommand("GetAppConfig", oCnn);
-                {
-                    oCmd.CommandType = CommandType.StoredProcedure;
-                    oCmd.Parameters.AddWithValue("@aDoWhat", _DoWhat);
-                    oCmd.Parameters.AddWithValue("@aAppKey", _AppKey);
-                }
+                oCmd.CommandType = CommandType.StoredProcedure;
+                oCmd.Parameters.AddWithValue("@aDoWhat", _DoWhat);
+                oCmd.Parameters.AddWithValue("@aAppKey", _AppKey);
                 oDA = new MySqlDataAdapter();
                 oDS = new DataSet();
                 oDA.SelectCommand = oCmd;

@@ -157,13 +157,11 @@ namespace rennoVex
             try
             {
                 oCmd = new MySqlCommand("GetTapFile", oCnn);
-                {
-                    oCmd.CommandType = CommandType.StoredProcedure;
-                    // The names must match the procedure's parameter names, because
-                    // stored-procedure parameters are bound by name.
-                    oCmd.Parameters.AddWithValue("@aBatchFileId", _BatchFileId);
-                    oCmd.Parameters.AddWithValue("@aDoWhat", _DoWhat);
-                }
+                oCmd.CommandType = CommandType.StoredProcedure;
+                // The names must match the procedure's parameter names, because
+                // stored-procedure parameters are bound by name.
+                oCmd.Parameters.AddWithValue("@aBatchFileId", _BatchFileId);
+                oCmd.Parameters.AddWithValue("@aDoWhat", _DoWhat);
 
                 oDA = new MySqlDataAdapter();
                 oDS = new DataSet();
@@ -205,49 +203,45 @@ namespace rennoVex
                 // The transaction must belong to oCnn, and it must be passed here so the insert
                 // takes part in it.
                 oCmd = new MySqlCommand("TapReturnInsert", oCnn, oTrxns);
-                {
-                    oCmd.CommandType = CommandType.StoredProcedure;
-                    // This list has one entry for each parameter of the TapReturnInsert procedure.
-                    // Adding, removing or renaming a field means changing the procedure too.
-                    oCmd.Parameters.AddWithValue("aBatchFileId", _BatchFileId);
-                    oCmd.Parameters.AddWithValue("aFileName", _FileName);
-                    oCmd.Parameters.AddWithValue("aC1", _C1);
-                    oCmd.Parameters.AddWithValue("aC2", _C2);
-                    oCmd.Parameters.AddWithValue("aC3", _C3);
-                    oCmd.Parameters.AddWithValue("aC4", _C4);
-                    oCmd.Parameters.AddWithValue("aB5", _B5);
-                    oCmd.Parameters.AddWithValue("aC6", _C6);
-                    oCmd.Parameters.AddWithValue("aC7", _C7);
-                    oCmd.Parameters.AddWithValue("aC8", _C8);
-                    oCmd.Parameters.AddWithValue("aC9", _C9);
-                    oCmd.Parameters.AddWithValue("aC10", _C10);
-                    oCmd.Parameters.AddWithValue("aC11", _C11);
-                    oCmd.Parameters.AddWithValue("aC12", _C12);
-                    oCmd.Parameters.AddWithValue("aC13", _C13);
-                    oCmd.Parameters.AddWithValue("aC14", _C14);
-                    oCmd.Parameters.AddWithValue("aI15", _I15);
-                    oCmd.Parameters.AddWithValue("aC16", _C16);
-                    oCmd.Parameters.AddWithValue("aI17", _I17);
-                    oCmd.Parameters.AddWithValue("aC18", _C18);
-                    oCmd.Parameters.AddWithValue("aI19", _I19);
-                    oCmd.Parameters.AddWithValue("aC20", _C20);
-                    oCmd.Parameters.AddWithValue("aI21", _I21);
-                    oCmd.Parameters.AddWithValue("aC22", _C22);
-                    oCmd.Parameters.AddWithValue("aI23", _I23);
-                    oCmd.Parameters.AddWithValue("aC24", _C24);
-                    oCmd.Parameters.AddWithValue("aC25", _C25);
-                    // UserId is sent with the row so the procedure can record who saved it.
-                    oCmd.Parameters.AddWithValue("aUserId", _UserId);
-                }
+                oCmd.CommandType = CommandType.StoredProcedure;
+                // This list has one entry for each parameter of the TapReturnInsert procedure.
+                // Adding, removing or renaming a field means changing the procedure too.
+                oCmd.Parameters.AddWithValue("aBatchFileId", _BatchFileId);
+                oCmd.Parameters.AddWithValue("aFileName", _FileName);
+                oCmd.Parameters.AddWithValue("aC1", _C1);
+                oCmd.Parameters.AddWithValue("aC2", _C2);
+                oCmd.Parameters.AddWithValue("aC3", _C3);
+                oCmd.Parameters.AddWithValue("aC4", _C4);
+                oCmd.Parameters.AddWithValue("aB5", _B5);
+                oCmd.Parameters.AddWithValue("aC6", _C6);
+                oCmd.Parameters.AddWithValue("aC7", _C7);
+                oCmd.Parameters.AddWithValue("aC8", _C8);
+                oCmd.Parameters.AddWithValue("aC9", _C9);
+                oCmd.Parameters.AddWithValue("aC10", _C10);
+                oCmd.Parameters.AddWithValue("aC11", _C11);
+                oCmd.Parameters.AddWithValue("aC12", _C12);
+                oCmd.Parameters.AddWithValue("aC13", _C13);
+                oCmd.Parameters.AddWithValue("aC14", _C14);
+                oCmd.Parameters.AddWithValue("aI15", _I15);
+                oCmd.Parameters.AddWithValue("aC16", _C16);
+                oCmd.Parameters.AddWithValue("aI17", _I17);
+                oCmd.Parameters.AddWithValue("aC18", _C18);
+                oCmd.Parameters.AddWithValue("aI19", _I19);
+                oCmd.Parameters.AddWithValue("aC20", _C20);
+                oCmd.Parameters.AddWithValue("aI21", _I21);
+                oCmd.Parameters.AddWithValue("aC22", _C22);
+                oCmd.Parameters.AddWithValue("aI23", _I23);
+                oCmd.Parameters.AddWithValue("aC24", _C24);
+                oCmd.Parameters.AddWithValue("aC25", _C25);
+                // UserId is sent with the row so the procedure can record who saved it.
+                oCmd.Parameters.AddWithValue("aUserId", _UserId);
 
                 oda = new MySqlDataAdapter();
-                {
-                    oDs = new DataSet();
-                    // The insert procedure is run through the adapter's SelectCommand so that
-                    // whatever it selects back can be read as a result set.
-                    oda.SelectCommand = oCmd;
-                    oda.Fill(oDs);
-                }
+                oDs = new DataSet();
+                // The insert procedure is run through the adapter's SelectCommand so that
+                // whatever it selects back can be read as a result set.
+                oda.SelectCommand = oCmd;
+                oda.Fill(oDs);
 
                 if (oDs.Tables.Count > 0)
                 {
