@@ -5,7 +5,6 @@ Imports zaldarixCrypt
 Imports rennoVex
 Imports lormeVio
 Imports MySql.Data.MySqlClient
-Imports UBS.Common.RemotingLayer
 
 Partial Public Class frmGafInfo
     Inherits System.Windows.Forms.Form

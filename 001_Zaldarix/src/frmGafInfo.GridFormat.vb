@@ -1,13 +1,8 @@
 Imports lormeVio
 Imports zaldarixCrypt
-Imports UBS.Phoenix.Services.Common.Public
-Imports UBS.Phoenix.Services.Common.Public.Banner
-Imports UBS.Phoenix.Services.Common.Public.User
 Imports MySql.Data.MySqlClient
 Imports System.Net.Mail
 Imports System.Data.SqlClient
-Imports UBS.Phoenix.Services.Common
-Imports UBS.Phoenix.Services.Common.GAF
 Imports DevExpress.XtraEditors.Repository
 
 Partial Public Class frmGafInfo

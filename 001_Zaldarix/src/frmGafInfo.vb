@@ -1,4 +1,3 @@
-Imports zaldarixCrypt.zaldarixCrypt
 Imports MySql.Data.MySqlClient
 Imports rennoVex
 

@@ -10,8 +10,6 @@ Imports zaldarixBanner.BannerImages
 Imports System.Text
 Imports System.Xml.XPath
 Imports System.Diagnostics.Process
-Imports zalneDor.User
-Imports rennoVex.Gaf
 
 ''' <summary>
 ''' Main window. Shows the signed-in user's details, opens the child forms, rotates clickable
