@@ -194,8 +194,8 @@ Public Class frmGafDetails
 
     Private Sub SetGridViewFormat(ByRef aGridView As DevExpress.XtraGrid.Views.Grid.GridView)
         Dim aSection As String = Nothing
-        Dim amyr As Boolean = False
-        Dim aGst As Boolean = False
+        Dim aMyrValue As Boolean = False
+        Dim aGstAmount As Boolean = False
         Dim i As Int32 = 0
 
         Try
@@ -222,8 +222,8 @@ Public Class frmGafDetails
                 String.Compare(aSection, "15). Total Value of Other Supplies") = 0 Or
                 String.Compare(aSection, "18). Total Value of Bad Debt Recovered Inclusive Tax") = 0 Then
                 'Myr Value
-                amyr = True
-                aGst = False
+                aMyrValue = True
+                aGstAmount = False
 
             ElseIf String.Compare(aSection, "6a). Total Value of Standard Rated Acquisition") = 0 Or
                         String.Compare(aSection, "6b). Total Input Tax (Inclusive Of Tax Value On Bad Debt Relief & Other Adjustments)") = 0 Or
@@ -231,8 +231,8 @@ Public Class frmGafDetails
                         String.Compare(aSection, "16). Total Value of Capital Goods Acquired") = 0 Or
                         String.Compare(aSection, "17). Total Value of Bad Debt Relief Inclusive Tax") = 0 Then
                 'GST amount
-                amyr = False
-                aGst = True
+                aMyrValue = False
+                aGstAmount = True
             End If
 
             If aGridView.Name = gvDetails.Name Then
@@ -247,7 +247,7 @@ Public Class frmGafDetails
                     End With
 
                     'Myr Value Columns
-                    If amyr Then
+                    If aMyrValue Then
                         ' Each of these column names must be in the GetCompareDetails result. If
                         ' one is missing, formatting fails and Load shows the error.
                         With .Columns("Supply Value MYR")
@@ -289,7 +289,7 @@ Public Class frmGafDetails
                         End With
 
                         'GST Amount Column
-                    ElseIf aGst Then
+                    ElseIf aGstAmount Then
                         With .Columns("Purchase Value MYR")
                             .AppearanceCell.TextOptions.HAlignment = HorzAlignment.Far
                             .BestFit()
@@ -337,8 +337,8 @@ Public Class frmGafDetails
 
         Finally
             i = 0
-            amyr = False
-            aGst = False
+            aMyrValue = False
+            aGstAmount = False
             aSection = Nothing
 
         End Try

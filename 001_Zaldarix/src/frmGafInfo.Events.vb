@@ -209,12 +209,12 @@ Partial Public Class frmGafInfo
 
     Private Sub GridView_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         Dim strProcName As String = "GridView_MouseDown"
-        Dim OurViewName As String = Nothing
+        Dim OurSection As String = Nothing
         Dim pTmpStr As String = Nothing
-        Dim pStrValue As Decimal = 0
+        Dim pDecValue As Decimal = 0
         Dim OurHit As DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo = Nothing
 
-        Dim fraGafSummary As frmGafSummary = Nothing
+        Dim frmGafSummary As frmGafSummary = Nothing
         Try
             OurHit = CType(sender, DevExpress.XtraGrid.Views.Grid.GridView).CalcHitInfo(New System.Drawing.Point(e.X, e.Y))
 
@@ -226,20 +226,20 @@ Partial Public Class frmGafInfo
                     ' Numeric cell values are passed on re-formatted with pFormatDecimal.
                     ' Non-numeric text is passed unchanged.
                     If IsNumeric(pTmpStr) Then
-                        pStrValue = CDec(pTmpStr)
-                        pTmpStr = pStrValue.ToString(pFormatDecimal)
+                        pDecValue = CDec(pTmpStr)
+                        pTmpStr = pDecValue.ToString(pFormatDecimal)
                     End If
 
                     ' A blank cell opens nothing. A DBNull value becomes an empty string here.
                     If String.Compare(pTmpStr.Trim, String.Empty) <> 0 Then
-                        OurViewName = CType(sender, DevExpress.XtraGrid.Views.Grid.GridView).GetRowCellValue(OurHit.RowHandle, "Section").ToString
+                        OurSection = CType(sender, DevExpress.XtraGrid.Views.Grid.GridView).GetRowCellValue(OurHit.RowHandle, "Section").ToString
                         ' Every & in the section name is doubled before it is handed on, so "A &
                         ' B" arrives as "A && B".
-                        OurViewName = OurViewName.Replace("&", "&&")
+                        OurSection = OurSection.Replace("&", "&&")
 
                         ' A row with a blank "Section" value opens no summary.
-                        If String.Compare(OurViewName.Trim, String.Empty) <> 0 Then
-                            Form_Init(fraGafSummary, _FileId, OurViewName, pTmpStr, True)
+                        If String.Compare(OurSection.Trim, String.Empty) <> 0 Then
+                            Form_Init(frmGafSummary, _FileId, OurSection, pTmpStr, True)
                         End If
                     End If
                 End If
@@ -250,12 +250,12 @@ Partial Public Class frmGafInfo
         Finally
             OurHit = Nothing
             pTmpStr = Nothing
-            pStrValue = 0
-            OurViewName = Nothing
+            pDecValue = 0
+            OurSection = Nothing
             strProcName = Nothing
             ' The summary form is disposed when this handler ends, so whatever Form_Init does with
             ' it must be finished by then.
-            Form_Dispose(fraGafSummary)
+            Form_Dispose(frmGafSummary)
         End Try
     End Sub
 
@@ -334,7 +334,7 @@ Partial Public Class frmGafInfo
     Private Sub GridView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim strProcName As String = "GridView_Click"
         Dim GridView As DevExpress.XtraGrid.Views.Grid.GridView = Nothing
-        Dim MousePostion As System.Drawing.Point = Nothing
+        Dim ClientPosition As System.Drawing.Point = Nothing
 
         Try
             GridView = CType(sender, DevExpress.XtraGrid.Views.Grid.GridView)
@@ -345,15 +345,15 @@ Partial Public Class frmGafInfo
             GridView.FocusedRowHandle >= 0) Then 'And it is a row and not the header
 
                 ' The point is converted to grid client coordinates before the hit test.
-                MousePostion = GridView.GridControl.PointToClient(Control.MousePosition)
-                Call DoRow_DoubleClick(GridView, MousePostion, "Line")
+                ClientPosition = GridView.GridControl.PointToClient(Control.MousePosition)
+                Call DoRow_DoubleClick(GridView, ClientPosition, "Line")
             End If
 
         Catch ex As Exception
             Call Show_ErrorMessage(_ModuleName, strProcName, ex, False)
         Finally
             strProcName = Nothing
-            MousePostion = Nothing
+            ClientPosition = Nothing
             GridView = Nothing
         End Try
     End Sub
@@ -361,7 +361,7 @@ Partial Public Class frmGafInfo
     Private Sub GridView_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim strProcName As String = "GridView_DoubleClick"
         Dim GridView As DevExpress.XtraGrid.Views.Grid.GridView = Nothing
-        Dim MousePostion As System.Drawing.Point = Nothing
+        Dim ClientPosition As System.Drawing.Point = Nothing
 
         Try
             GridView = CType(sender, DevExpress.XtraGrid.Views.Grid.GridView)
@@ -370,15 +370,15 @@ Partial Public Class frmGafInfo
             GridView.Name = gvProblemSummary.Name) AndAlso ('And it must be a fixed gridview name
             GridView.FocusedRowHandle >= 0) Then 'And it is a row and not the header
 
-                MousePostion = GridView.GridControl.PointToClient(Control.MousePosition)
-                Call DoRow_DoubleClick(GridView, MousePostion, "Description")
+                ClientPosition = GridView.GridControl.PointToClient(Control.MousePosition)
+                Call DoRow_DoubleClick(GridView, ClientPosition, "Description")
             End If
 
         Catch ex As Exception
             Call Show_ErrorMessage(_ModuleName, strProcName, ex, False)
         Finally
             strProcName = Nothing
-            MousePostion = Nothing
+            ClientPosition = Nothing
             GridView = Nothing
         End Try
     End Sub

@@ -24,7 +24,7 @@ Partial Public Class frmGafInfo
         Dim l_Line As String = Nothing
         Dim l_UISummaryInfo As String = Nothing
         Dim l_UIDetailInfo As String = Nothing
-        Dim l_Delimitor As String = Nothing
+        Dim l_Delimiter As String = Nothing
         Dim l_StatusMsg As String = Nothing
         Dim l_Message As String = Nothing
 
@@ -41,7 +41,7 @@ Partial Public Class frmGafInfo
 
         Dim l_Reader As StreamReader = Nothing
         Try
-            l_Delimitor = "|"
+            l_Delimiter = "|"
 
             l_CurrentLineCount = 0
             l_ErrLineCount = 0
@@ -104,7 +104,7 @@ Partial Public Class frmGafInfo
                                     ' tried.
                                     If l_CompanyDataIsAdded = False Then
                                         l_CompanyDataIsAdded = True
-                                        l_Message = CaptureGafTxtLineCompany(aCnn, aTrxns, l_ErrLineCount, l_BatchFileId, l_CurrentLineCount, l_Line, l_Delimitor)
+                                        l_Message = CaptureGafTxtLineCompany(aCnn, aTrxns, l_ErrLineCount, l_BatchFileId, l_CurrentLineCount, l_Line, l_Delimiter)
                                         ' A numeric result means the capture succeeded; any other
                                         ' text is the problem to log. The capture may already have
                                         ' logged field errors through the ByRef counter, so one
@@ -120,19 +120,19 @@ Partial Public Class frmGafInfo
                                         CaptureBatchFileError(aCnn, aTrxns, l_BatchFileId, l_CurrentLineCount, l_StatusMsg, l_Line)
                                     End If
                                 ElseIf String.Compare(l_RecordType.ToLower().Trim(), "p") = 0 Then
-                                    l_Message = CaptureGafTxtVer1LinePurchase(aCnn, aTrxns, l_ErrLineCount, l_BatchFileId, l_CurrentLineCount, l_Line, l_Delimitor)
+                                    l_Message = CaptureGafTxtVer1LinePurchase(aCnn, aTrxns, l_ErrLineCount, l_BatchFileId, l_CurrentLineCount, l_Line, l_Delimiter)
                                     If Not IsNumeric(l_Message) Then
                                         l_ErrLineCount = l_ErrLineCount + 1
                                         CaptureBatchFileError(aCnn, aTrxns, l_BatchFileId, l_CurrentLineCount, l_Message, l_Line)
                                     End If
                                 ElseIf String.Compare(l_RecordType.ToLower().Trim(), "s") = 0 Then
-                                    l_Message = CaptureGafTxtVer1LineSupply(aCnn, aTrxns, l_ErrLineCount, l_BatchFileId, l_CurrentLineCount, l_Line, l_Delimitor)
+                                    l_Message = CaptureGafTxtVer1LineSupply(aCnn, aTrxns, l_ErrLineCount, l_BatchFileId, l_CurrentLineCount, l_Line, l_Delimiter)
                                     If Not IsNumeric(l_Message) Then
                                         l_ErrLineCount = l_ErrLineCount + 1
                                         CaptureBatchFileError(aCnn, aTrxns, l_BatchFileId, l_CurrentLineCount, l_Message, l_Line)
                                     End If
                                 ElseIf String.Compare(l_RecordType.ToLower().Trim(), "l") = 0 Then
-                                    l_Message = CaptureGafTxtVer1LineLedger(aCnn, aTrxns, l_ErrLineCount, l_BatchFileId, l_CurrentLineCount, l_Line, l_Delimitor)
+                                    l_Message = CaptureGafTxtVer1LineLedger(aCnn, aTrxns, l_ErrLineCount, l_BatchFileId, l_CurrentLineCount, l_Line, l_Delimiter)
                                     If Not IsNumeric(l_Message) Then
                                         l_ErrLineCount = l_ErrLineCount + 1
                                         CaptureBatchFileError(aCnn, aTrxns, l_BatchFileId, l_CurrentLineCount, l_Message, l_Line)
@@ -142,7 +142,7 @@ Partial Public Class frmGafInfo
                                     ' captured, even if its capture fails.
                                     If l_FooterDataIsAdded = False Then
                                         l_FooterDataIsAdded = True
-                                        l_Message = CaptureGafTxtLineFooter(aCnn, aTrxns, l_ErrLineCount, l_BatchFileId, l_CurrentLineCount, l_Line, l_Delimitor)
+                                        l_Message = CaptureGafTxtLineFooter(aCnn, aTrxns, l_ErrLineCount, l_BatchFileId, l_CurrentLineCount, l_Line, l_Delimiter)
                                         If Not IsNumeric(l_Message) Then
                                             l_ErrLineCount = l_ErrLineCount + 1
                                             CaptureBatchFileError(aCnn, aTrxns, l_BatchFileId, l_CurrentLineCount, l_Message, l_Line)
@@ -208,7 +208,7 @@ Partial Public Class frmGafInfo
             l_UISummaryInfo = Nothing
             l_UIDetailInfo = Nothing
             l_Message = Nothing
-            l_Delimitor = Nothing
+            l_Delimiter = Nothing
 
             l_TotalLineCount = Nothing
             l_CurrentLineCount = Nothing

@@ -128,7 +128,7 @@ Public Class frmGafList
 
     Private Sub DataSetGet(ByRef aCnn As MySqlConnection,
                            ByRef aDS As DataSet)
-        Dim myGstAudit As GstDiagnosticToolBatchFiles = Nothing
+        Dim myBatchFiles As GstDiagnosticToolBatchFiles = Nothing
         Dim strMsg As String = Nothing
 
         Try
@@ -136,34 +136,34 @@ Public Class frmGafList
                 aDS = New DataSet
             End If
 
-            myGstAudit = New GstDiagnosticToolBatchFiles
-            myGstAudit.DoWhat = 1
-            myGstAudit.FileName = CType(txtFileName.Text, String).Trim
-            myGstAudit.CompanyName = CType(txtCompanyName.Text, String).Trim
-            myGstAudit.SoftwareVersion = CType(txtSoftVer.Text, String).Trim
+            myBatchFiles = New GstDiagnosticToolBatchFiles
+            myBatchFiles.DoWhat = 1
+            myBatchFiles.FileName = txtFileName.Text.Trim
+            myBatchFiles.CompanyName = txtCompanyName.Text.Trim
+            myBatchFiles.SoftwareVersion = txtSoftVer.Text.Trim
 
-            If myGstAudit.FileName.Length > 0 Then
+            If myBatchFiles.FileName.Length > 0 Then
                 ' Single quotes and ampersands are doubled before the filter values reach
                 ' GetBatchFiles. Each filter is trimmed first, and an empty filter is passed on as
                 ' an empty string.
-                myGstAudit.FileName = myGstAudit.FileName.Replace("'", "''")
-                myGstAudit.FileName = myGstAudit.FileName.Replace("&", "&&")
+                myBatchFiles.FileName = myBatchFiles.FileName.Replace("'", "''")
+                myBatchFiles.FileName = myBatchFiles.FileName.Replace("&", "&&")
             End If
 
-            If myGstAudit.CompanyName.Length > 0 Then
-                myGstAudit.CompanyName = myGstAudit.CompanyName.Replace("'", "''")
-                myGstAudit.CompanyName = myGstAudit.CompanyName.Replace("&", "&&")
+            If myBatchFiles.CompanyName.Length > 0 Then
+                myBatchFiles.CompanyName = myBatchFiles.CompanyName.Replace("'", "''")
+                myBatchFiles.CompanyName = myBatchFiles.CompanyName.Replace("&", "&&")
             End If
 
-            If myGstAudit.SoftwareVersion.Length > 0 Then
-                myGstAudit.SoftwareVersion = myGstAudit.SoftwareVersion.Replace("'", "''")
-                myGstAudit.SoftwareVersion = myGstAudit.SoftwareVersion.Replace("&", "&&")
+            If myBatchFiles.SoftwareVersion.Length > 0 Then
+                myBatchFiles.SoftwareVersion = myBatchFiles.SoftwareVersion.Replace("'", "''")
+                myBatchFiles.SoftwareVersion = myBatchFiles.SoftwareVersion.Replace("&", "&&")
             End If
 
             ' aDS is ByRef, so the caller gets this copy. ExecuteRefresh disposes it after
             ' binding.
-            aDS = myGstAudit.GetBatchFiles(aCnn).Copy
-            myGstAudit = Nothing
+            aDS = myBatchFiles.GetBatchFiles(aCnn).Copy
+            myBatchFiles = Nothing
 
             strMsg = "{0} file(s) found in the database."
 
@@ -242,49 +242,49 @@ Public Class frmGafList
 
     Private Sub ScreenInit()
         Dim strFilePath As String = Nothing
-        Dim strFilePath01 As String = Nothing
-        Dim strFilePath02 As String = Nothing
-        Dim strFilePath03 As String = Nothing
-        Dim strFilePath04 As String = Nothing
+        Dim strCloseImgPath As String = Nothing
+        Dim strResetImgPath As String = Nothing
+        Dim strRefreshImgPath As String = Nothing
+        Dim strAddImgPath As String = Nothing
 
         Try
             Me.Text = "GST Audit Files Listing"
             lblTitle.Text = Me.Text
 
             strFilePath = Application.StartupPath + "\images\accounting_icon.ico"
-            strFilePath01 = Application.StartupPath + "\images\close.png"
-            strFilePath02 = Application.StartupPath + "\images\reset.png"
-            strFilePath03 = Application.StartupPath + "\images\refresh.png"
-            strFilePath04 = Application.StartupPath + "\images\add.png"
+            strCloseImgPath = Application.StartupPath + "\images\close.png"
+            strResetImgPath = Application.StartupPath + "\images\reset.png"
+            strRefreshImgPath = Application.StartupPath + "\images\refresh.png"
+            strAddImgPath = Application.StartupPath + "\images\add.png"
 
             ' A missing image file is skipped, and the form still opens without it.
             If IO.File.Exists(strFilePath) Then
                 Me.Icon = New Icon(strFilePath)
             End If
 
-            If IO.File.Exists(strFilePath01) Then
-                btnClose.Image = New Bitmap(strFilePath01)
+            If IO.File.Exists(strCloseImgPath) Then
+                btnClose.Image = New Bitmap(strCloseImgPath)
             End If
 
-            If IO.File.Exists(strFilePath04) Then
-                btnNew.Image = New Bitmap(strFilePath04)
+            If IO.File.Exists(strAddImgPath) Then
+                btnNew.Image = New Bitmap(strAddImgPath)
             End If
 
-            If IO.File.Exists(strFilePath03) Then
-                btnRefresh.Image = New Bitmap(strFilePath03)
+            If IO.File.Exists(strRefreshImgPath) Then
+                btnRefresh.Image = New Bitmap(strRefreshImgPath)
             End If
 
-            If IO.File.Exists(strFilePath02) Then
-                btnReset.Image = New Bitmap(strFilePath02)
+            If IO.File.Exists(strResetImgPath) Then
+                btnReset.Image = New Bitmap(strResetImgPath)
             End If
         Catch ex As Exception
             Throw New Exception(ex.Message, ex.InnerException)
         Finally
             strFilePath = Nothing
-            strFilePath01 = Nothing
-            strFilePath03 = Nothing
-            strFilePath02 = Nothing
-            strFilePath04 = Nothing
+            strCloseImgPath = Nothing
+            strRefreshImgPath = Nothing
+            strResetImgPath = Nothing
+            strAddImgPath = Nothing
         End Try
     End Sub
 #End Region ' Common Method

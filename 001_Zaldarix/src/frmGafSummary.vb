@@ -529,9 +529,9 @@ Public Class frmGafSummary
     ''' For the six list sections the outcome message replaces the caller's amount in lblAmt. The
     ''' line count and summary sections keep the text from SetProperty.
     ''' </summary>
-    Private Sub DataSetGet(ByRef aCnn As MySqlConnection, ByRef aGridControl As GridControl, aiBatchFileId As Integer)
+    Private Sub DataSetGet(ByRef aCnn As MySqlConnection, ByRef aGridControl As GridControl, aBatchFileId As Integer)
         Dim oDS As DataSet = Nothing
-        Dim oBag As GstDiagnosticToolBatchFiles = Nothing
+        Dim oBatchFile As GstDiagnosticToolBatchFiles = Nothing
         Dim sMsg As String = Nothing
 
         Try
@@ -539,12 +539,12 @@ Public Class frmGafSummary
             oDS = New DataSet
 
             If aGridControl.Name = gcSummary.Name Then
-                oBag = New GstDiagnosticToolBatchFiles
+                oBatchFile = New GstDiagnosticToolBatchFiles
                 If String.Compare(lblSection.Text.Trim(), "Detect Invalid Tax Codes at Purchase") = 0 Then
-                    oBag.RowId = aiBatchFileId
-                    oBag.DoWhat = _DoWhat
+                    oBatchFile.RowId = aBatchFileId
+                    oBatchFile.DoWhat = _DoWhat
                     ' Copy() gives the form its own dataset with the same structure and rows.
-                    oDS = oBag.DetectInvalidTaxCode(aCnn).Copy()
+                    oDS = oBatchFile.DetectInvalidTaxCode(aCnn).Copy()
 
                     If oDS.Tables(0).Rows.Count > 0 Then
                         ' The count is the number of returned rows.
@@ -554,9 +554,9 @@ Public Class frmGafSummary
                     End If
                     lblAmt.Text = sMsg
                 ElseIf String.Compare(lblSection.Text.Trim(), "Detect Invalid Tax Codes at Supply") = 0 Then
-                    oBag.RowId = aiBatchFileId
-                    oBag.DoWhat = _DoWhat
-                    oDS = oBag.DetectInvalidTaxCode(aCnn).Copy()
+                    oBatchFile.RowId = aBatchFileId
+                    oBatchFile.DoWhat = _DoWhat
+                    oDS = oBatchFile.DetectInvalidTaxCode(aCnn).Copy()
 
                     If oDS.Tables(0).Rows.Count > 0 Then
                         sMsg = String.Format("Ooops! You have {0} invalid tax code(s) in Supply records. Please check your billing entry.", oDS.Tables(0).Rows.Count)
@@ -565,9 +565,9 @@ Public Class frmGafSummary
                     End If
                     lblAmt.Text = sMsg
                 ElseIf String.Compare(lblSection.Text.Trim(), "Find Duplicate Invoice at Purchase") = 0 Then
-                    oBag.RowId = aiBatchFileId
-                    oBag.DoWhat = _DoWhat
-                    oDS = oBag.DetectDuplicateInvoice(aCnn).Copy()
+                    oBatchFile.RowId = aBatchFileId
+                    oBatchFile.DoWhat = _DoWhat
+                    oDS = oBatchFile.DetectDuplicateInvoice(aCnn).Copy()
 
                     If oDS.Tables(0).Rows.Count > 0 Then
                         sMsg = "Ooops! You have duplicate invoice in Purchase records. Please check your billing entry."
@@ -576,9 +576,9 @@ Public Class frmGafSummary
                     End If
                     lblAmt.Text = sMsg
                 ElseIf String.Compare(lblSection.Text.Trim(), "Find Duplicate Invoice at Supply") = 0 Then
-                    oBag.RowId = aiBatchFileId
-                    oBag.DoWhat = _DoWhat
-                    oDS = oBag.DetectDuplicateInvoice(aCnn).Copy()
+                    oBatchFile.RowId = aBatchFileId
+                    oBatchFile.DoWhat = _DoWhat
+                    oDS = oBatchFile.DetectDuplicateInvoice(aCnn).Copy()
 
                     If oDS.Tables(0).Rows.Count > 0 Then
                         sMsg = "Ooops! You have duplicate invoice in Supply records. Please check your billing entry."
@@ -587,9 +587,9 @@ Public Class frmGafSummary
                     End If
                     lblAmt.Text = sMsg
                 ElseIf String.Compare(lblSection.Text.Trim(), "Find Purchase Invoice Not Listed In Ledger") = 0 Then
-                    oBag.RowId = aiBatchFileId
-                    oBag.DoWhat = _DoWhat
-                    oDS = oBag.DetectUnledgerInvoice(aCnn).Copy()
+                    oBatchFile.RowId = aBatchFileId
+                    oBatchFile.DoWhat = _DoWhat
+                    oDS = oBatchFile.DetectUnledgerInvoice(aCnn).Copy()
 
                     If oDS.Tables(0).Rows.Count > 0 Then
                         sMsg = "Ooops! You have Purchase invoice which not listed in Ledger. Please make sure you have posted those Purchase invoice records to accounting."
@@ -598,9 +598,9 @@ Public Class frmGafSummary
                     End If
                     lblAmt.Text = sMsg
                 ElseIf String.Compare(lblSection.Text.Trim(), "Find Supply Invoice Not Listed In Ledger") = 0 Then
-                    oBag.RowId = aiBatchFileId
-                    oBag.DoWhat = _DoWhat
-                    oDS = oBag.DetectUnledgerInvoice(aCnn).Copy()
+                    oBatchFile.RowId = aBatchFileId
+                    oBatchFile.DoWhat = _DoWhat
+                    oDS = oBatchFile.DetectUnledgerInvoice(aCnn).Copy()
 
                     If oDS.Tables(0).Rows.Count > 0 Then
                         sMsg = "Ooops! You have Supply invoice which not listed in Ledger. Please make sure you have posted those Supply invoice records to accounting."
@@ -609,15 +609,15 @@ Public Class frmGafSummary
                     End If
                     lblAmt.Text = sMsg
                 ElseIf String.Compare(lblSection.Text.Trim(), "Compare GAF Line Count With Footer Count") = 0 Then
-                    oBag.RowId = aiBatchFileId
+                    oBatchFile.RowId = aBatchFileId
                     ' DoWhat is not set for this query.
-                    oDS = oBag.GetCompareRecordCount(aCnn).Copy()
+                    oDS = oBatchFile.GetCompareRecordCount(aCnn).Copy()
                 Else
-                    oBag.RowId = aiBatchFileId
+                    oBatchFile.RowId = aBatchFileId
                     ' A label shows "&&" as a single "&", so the section text is turned back into
                     ' the plain name before the query, for example "A && B" becomes "A & B".
-                    oBag.Section = lblSection.Text.Trim.Replace("&&", "&") ' Issue raised for the section name when it has "&" inside. It gave "&" and "&&" as return values while querying.
-                    oDS = oBag.GetCompareSummary(aCnn).Copy()
+                    oBatchFile.Section = lblSection.Text.Trim.Replace("&&", "&") ' Issue raised for the section name when it has "&" inside. It gave "&" and "&&" as return values while querying.
+                    oDS = oBatchFile.GetCompareSummary(aCnn).Copy()
                 End If
             End If
 
@@ -629,7 +629,7 @@ Public Class frmGafSummary
         Catch ex As Exception
             Throw New Exception(ex.Message, ex.InnerException)
         Finally
-            oBag = Nothing
+            oBatchFile = Nothing
             sMsg = Nothing
             DataSet_Dispose(oDS, False)
         End Try

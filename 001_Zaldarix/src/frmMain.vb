@@ -162,7 +162,6 @@ Public Class frmMain
     End Sub
 
     Private Sub ReadImageList()
-        Const strProcedureName As String = "ReadImageList"
         Dim objBannerImages As BannerImages = Nothing
         Dim sr As System.IO.StreamReader = Nothing
         Dim fileName As String = Nothing
@@ -379,14 +378,13 @@ Public Class frmMain
     End Sub
 
     Private Sub ScreenInit()
-        Const strProcedureName As String = "ScreenInit"
         Dim strAppIconPath As String = Nothing
         Dim strAboutImgPath As String = Nothing
-        Dim strCommpIImgPath As String = Nothing
+        Dim strMyUbsImgPath As String = Nothing
         Dim strSettingImgPath As String = Nothing
         Dim strUserImgPath As String = Nothing
-        Dim strGitDAImgPath As String = Nothing
-        Dim strUGImgPath As String = Nothing
+        Dim strGafListImgPath As String = Nothing
+        Dim strUserGuideImgPath As String = Nothing
 
         Try
             Me.Text = String.Format("{0} version {1}", Application.ProductName, Application.ProductVersion)
@@ -395,11 +393,11 @@ Public Class frmMain
             'add the app icon
             strAppIconPath = Application.StartupPath & "\images\accounting_icon.ico"
             strAboutImgPath = Application.StartupPath & "\images\about.png"
-            strCommpIImgPath = Application.StartupPath & "\images\sagelogo.jpg"
+            strMyUbsImgPath = Application.StartupPath & "\images\sagelogo.jpg"
             strSettingImgPath = Application.StartupPath & "\images\setting.png"
             strUserImgPath = Application.StartupPath & "\images\users.png"
-            strGitDAImgPath = Application.StartupPath & "\images\gst_rmcd_2.png"
-            strUGImgPath = Application.StartupPath & "\images\user_guide.png"
+            strGafListImgPath = Application.StartupPath & "\images\gst_rmcd_2.png"
+            strUserGuideImgPath = Application.StartupPath & "\images\user_guide.png"
 
             ' Each image is optional. A missing file leaves the designer's look unchanged.
             If File.Exists(strAppIconPath) Then
@@ -414,20 +412,20 @@ Public Class frmMain
                 btnConfig.Image = New Drawing.Bitmap(strSettingImgPath)
             End If
 
-            If File.Exists(strCommpIImgPath) Then
-                btnMyUbs.Image = New Drawing.Bitmap(strCommpIImgPath)
+            If File.Exists(strMyUbsImgPath) Then
+                btnMyUbs.Image = New Drawing.Bitmap(strMyUbsImgPath)
             End If
 
             If File.Exists(strUserImgPath) Then
                 btnUsersList.Image = New Drawing.Bitmap(strUserImgPath)
             End If
 
-            If File.Exists(strGitDAImgPath) Then
-                btnGafList.Image = New Drawing.Bitmap(strGitDAImgPath)
+            If File.Exists(strGafListImgPath) Then
+                btnGafList.Image = New Drawing.Bitmap(strGafListImgPath)
             End If
 
-            If File.Exists(strUGImgPath) Then
-                btnUserGuide.Image = New Drawing.Bitmap(strUGImgPath)
+            If File.Exists(strUserGuideImgPath) Then
+                btnUserGuide.Image = New Drawing.Bitmap(strUserGuideImgPath)
             End If
 
             'add login details to status bar
@@ -445,11 +443,11 @@ Public Class frmMain
         Finally
             strAppIconPath = Nothing
             strAboutImgPath = Nothing
-            strCommpIImgPath = Nothing
+            strMyUbsImgPath = Nothing
             strSettingImgPath = Nothing
             strUserImgPath = Nothing
-            strGitDAImgPath = Nothing
-            strUGImgPath = Nothing
+            strGafListImgPath = Nothing
+            strUserGuideImgPath = Nothing
         End Try
     End Sub
 

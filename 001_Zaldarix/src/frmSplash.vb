@@ -65,7 +65,7 @@ Public Class frmSplash
     End Sub
 
     Private Sub ReadImageList()
-        Dim stor_proc_name As String = "ReadImageList"
+        Dim procName As String = "ReadImageList"
 
         Dim sr As StreamReader = Nothing
         Dim FILE_NAME As String = Nothing
@@ -90,15 +90,15 @@ Public Class frmSplash
                 Try
                     My.Computer.Network.DownloadFile(webImage, localImage)
                 Catch ex As Exception
-                    modCommon.Show_ErrorMessage(_ModuleName, stor_proc_name, ex, True)
+                    modCommon.Show_ErrorMessage(_ModuleName, procName, ex, True)
                 End Try
                 fields = Nothing
             Loop
 
         Catch ex As Exception
-            modCommon.Show_ErrorMessage(_ModuleName, stor_proc_name, ex, True)
+            modCommon.Show_ErrorMessage(_ModuleName, procName, ex, True)
         Finally
-            stor_proc_name = Nothing
+            procName = Nothing
             FILE_NAME = Nothing
             webImage = Nothing
             fields = Nothing
@@ -111,7 +111,7 @@ Public Class frmSplash
         End Try
     End Sub
     Private Sub DownloadImageList()
-        Dim stor_proc_name As String = "DownloadImageList"
+        Dim procName As String = "DownloadImageList"
         Dim webImage As String = Nothing
         Dim localImagePath As String = Nothing
         Dim localImage As String = Nothing
@@ -128,16 +128,16 @@ Public Class frmSplash
             Try
                 My.Computer.Network.DownloadFile(webImage, localImagePath + localImage)
             Catch ex As Exception
-                modCommon.Show_ErrorMessage(_ModuleName, stor_proc_name, ex, True)
+                modCommon.Show_ErrorMessage(_ModuleName, procName, ex, True)
             End Try
 
         Catch ex As Exception
-            modCommon.Show_ErrorMessage(_ModuleName, stor_proc_name, ex, True)
+            modCommon.Show_ErrorMessage(_ModuleName, procName, ex, True)
         Finally
             webImage = Nothing
             localImagePath = Nothing
             localImage = Nothing
-            stor_proc_name = Nothing
+            procName = Nothing
         End Try
     End Sub
 
@@ -154,7 +154,7 @@ Public Class frmSplash
             ' Load image
             filename = Application.StartupPath + "\images\companylogo.jpg"
             If File.Exists(filename) Then
-                Me.BackgroundImage = CType(New Bitmap(filename), Image)
+                Me.BackgroundImage = New Bitmap(filename)
                 Me.BackgroundImageLayout = ImageLayout.Center
             End If
 

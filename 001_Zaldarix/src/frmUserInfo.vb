@@ -22,7 +22,7 @@ Public Class frmUserInfo
 
     Public Sub New()
 
-        Dim xErrorSession As String = "New"
+        Dim xProcedureName As String = "New"
 
         Try
             InitializeComponent()                 'This call is required by the designer.
@@ -39,14 +39,14 @@ Public Class frmUserInfo
         Catch ex As Exception
             ' Errors during construction are shown rather than thrown, so the form can still be
             ' created.
-            modCommon.Show_ErrorMessage(_ModuleName, xErrorSession, ex, False)
+            modCommon.Show_ErrorMessage(_ModuleName, xProcedureName, ex, False)
         End Try
 
     End Sub
 
     Private Sub frmUserInfo_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
-        Dim xErrorSession As String = "frmUserInfo_FormClosing"
+        Dim xProcedureName As String = "frmUserInfo_FormClosing"
 
         Try
             ' Reset so that a reused instance opens in create mode unless SetRowId is called
@@ -54,16 +54,16 @@ Public Class frmUserInfo
             _RowId = 0
 
         Catch ex As Exception
-            modCommon.Show_ErrorMessage(_ModuleName, xErrorSession, ex, False)
+            modCommon.Show_ErrorMessage(_ModuleName, xProcedureName, ex, False)
         Finally
-            xErrorSession = Nothing
+            xProcedureName = Nothing
         End Try
 
     End Sub
 
     Private Sub frmUserInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim xErrorSession As String = "frmUserInfo_Load"
+        Dim xProcedureName As String = "frmUserInfo_Load"
         Dim cnnMysql As MySqlConnection = Nothing
 
         Try
@@ -90,9 +90,9 @@ Public Class frmUserInfo
             End If
 
         Catch ex As Exception
-            modCommon.Show_ErrorMessage(_ModuleName, xErrorSession, ex, False)
+            modCommon.Show_ErrorMessage(_ModuleName, xProcedureName, ex, False)
         Finally
-            xErrorSession = Nothing
+            xProcedureName = Nothing
             modCommon.MysqlConnection_Dispose(cnnMysql)
         End Try
 
@@ -262,7 +262,7 @@ Public Class frmUserInfo
 
     Private Sub TextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
 
-        Dim xErrorSession As String = "TextBox_KeyPress"
+        Dim xProcedureName As String = "TextBox_KeyPress"
 
         Try
             ' Enter moves focus along the field order. For a new user the old password box is
@@ -285,16 +285,16 @@ Public Class frmUserInfo
             End If
 
         Catch ex As Exception
-            modCommon.Show_ErrorMessage(_ModuleName, xErrorSession, ex, False)
+            modCommon.Show_ErrorMessage(_ModuleName, xProcedureName, ex, False)
         Finally
-            xErrorSession = Nothing
+            xProcedureName = Nothing
         End Try
 
     End Sub
 
     Private Sub Button_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Dim xErrorSession As String = "Button_Click"
+        Dim xProcedureName As String = "Button_Click"
 
         Try
             ' Dispatch compares the sender to each field's Name, so renaming a button in the
@@ -309,9 +309,9 @@ Public Class frmUserInfo
             End Select
 
         Catch ex As Exception
-            modCommon.Show_ErrorMessage(_ModuleName, xErrorSession, ex, False)
+            modCommon.Show_ErrorMessage(_ModuleName, xProcedureName, ex, False)
         Finally
-            xErrorSession = Nothing
+            xProcedureName = Nothing
         End Try
 
     End Sub
@@ -322,50 +322,50 @@ Public Class frmUserInfo
     '2=Existing Mode
     '3=Update/Save Button Mode
     '4=Delete Mode
-    Private Sub ScreenInit(ByVal aSessionId As Integer)
+    Private Sub ScreenInit(ByVal aStage As Integer)
 
         ' Icon and button images are optional; a missing file leaves the default look.
-        Dim xFile1 As String = Nothing
-        Dim xFile2 As String = Nothing
-        Dim xFile3 As String = Nothing
-        Dim xFile4 As String = Nothing
+        Dim xIconFile As String = Nothing
+        Dim xCloseImage As String = Nothing
+        Dim xSaveImage As String = Nothing
+        Dim xDeleteImage As String = Nothing
 
         Try
-            If aSessionId = 0 Then
+            If aStage = 0 Then
                 Me.Text = "User Information"
                 lblTitle.Text = Me.Text
                 '
                 'Set icon, images
-                xFile1 = Application.StartupPath & "\images\accounting_icon.ico"
-                xFile2 = Application.StartupPath & "\images\close.png"
-                xFile3 = Application.StartupPath & "\images\save.png"
-                xFile4 = Application.StartupPath & "\images\delete.png"
+                xIconFile = Application.StartupPath & "\images\accounting_icon.ico"
+                xCloseImage = Application.StartupPath & "\images\close.png"
+                xSaveImage = Application.StartupPath & "\images\save.png"
+                xDeleteImage = Application.StartupPath & "\images\delete.png"
                 '
-                If System.IO.File.Exists(xFile1) = True Then Me.Icon = New Icon(xFile1)
-                If System.IO.File.Exists(xFile2) = True Then btnClose.Image = New Bitmap(xFile2)
-                If System.IO.File.Exists(xFile3) = True Then btnSave.Image = New Bitmap(xFile3)
-                If System.IO.File.Exists(xFile4) = True Then btnDelete.Image = New Bitmap(xFile4)
-            ElseIf aSessionId = 1 Then
+                If System.IO.File.Exists(xIconFile) = True Then Me.Icon = New Icon(xIconFile)
+                If System.IO.File.Exists(xCloseImage) = True Then btnClose.Image = New Bitmap(xCloseImage)
+                If System.IO.File.Exists(xSaveImage) = True Then btnSave.Image = New Bitmap(xSaveImage)
+                If System.IO.File.Exists(xDeleteImage) = True Then btnDelete.Image = New Bitmap(xDeleteImage)
+            ElseIf aStage = 1 Then
                 txtOldPassword.Visible = False
                 lblOldPassword.Visible = False
                 lblMandateOldPassword.Visible = False
-            ElseIf aSessionId = 2 Then
+            ElseIf aStage = 2 Then
                 txtOldPassword.Visible = True
                 lblOldPassword.Visible = True
                 lblMandateOldPassword.Visible = True
-            ElseIf aSessionId = 3 Then
+            ElseIf aStage = 3 Then
                 btnDelete.Visible = False
-            ElseIf aSessionId = 4 Then
+            ElseIf aStage = 4 Then
                 btnDelete.Visible = True
             End If
 
         Catch ex As Exception
             Throw New Exception(ex.Message, ex.InnerException)
         Finally
-            xFile1 = Nothing
-            xFile2 = Nothing
-            xFile3 = Nothing
-            xFile4 = Nothing
+            xIconFile = Nothing
+            xCloseImage = Nothing
+            xSaveImage = Nothing
+            xDeleteImage = Nothing
         End Try
 
     End Sub
