@@ -15,7 +15,7 @@ Partial Public Class frmGafInfo
                                                  ByRef aErrCount As Integer, aBatchFileId As Integer, aLineNo As Integer, _
                                                  aLine As String, aDelimiter As String) As String
         Dim mThisFuncName As String = "CaptureGafTxtVer2LineSupply"
-        Dim isSuccess As String = Nothing
+        Dim mResult As String = Nothing
         Dim mStrArr() As String = Nothing
         Dim mColumnsCount As Integer = 0
 
@@ -29,109 +29,109 @@ Partial Public Class frmGafInfo
             ' missing its trailing pipe has only 15 and is rejected.
             If (mStrArr.Length - 1) = mColumnsCount Then
                 If mStrArr.GetValue(0).ToString.Trim.Length > 1 Then
-                    isSuccess = "Record identifier for Supply record must be S."
+                    mResult = "Record identifier for Supply record must be S."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 ' Trim makes a field of only spaces count as empty.
                 If String.Compare(mStrArr.GetValue(1).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Sales Customer Name is empty. Please check your billing record, this should be the name of your customer."
+                    mResult = "Sales Customer Name is empty. Please check your billing record, this should be the name of your customer."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(4).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Sales Invoice Date is empty. Please check your billing record."
+                    mResult = "Sales Invoice Date is empty. Please check your billing record."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not mStrArr.GetValue(4).ToString.Trim.Contains("/") Then
                     ' The check for "/" runs before IsDateValid so that a wrong format gets its
                     ' own message, and only one date error is logged per field.
-                    isSuccess = "Sales Invoice Date must be in format of dd/MM/yyyy."
+                    mResult = "Sales Invoice Date must be in format of dd/MM/yyyy."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsDateValid(mStrArr.GetValue(4).ToString.Trim) Then
-                    isSuccess = "Sales Invoice Date must be a valid date value."
+                    mResult = "Sales Invoice Date must be a valid date value."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(5).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Sales Invoice Number is empty. Please check your billing record."
+                    mResult = "Sales Invoice Number is empty. Please check your billing record."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(7).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Sales Line Number is empty. Please check your billing record."
+                    mResult = "Sales Line Number is empty. Please check your billing record."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(8).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Sales Product Description is empty. This should be the description of the product being sold."
+                    mResult = "Sales Product Description is empty. This should be the description of the product being sold."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(9).ToString.Trim, String.Empty) = 0 Then
                     ' Empty amounts are rejected, and zero must be written as 0.
-                    isSuccess = "Sales Value In MYR is empty. Zero amount shall be represented by 0."
+                    mResult = "Sales Value In MYR is empty. Zero amount shall be represented by 0."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mStrArr.GetValue(9).ToString.Trim) Then
-                    isSuccess = "Sales Value In MYR must be a valid numeric value."
+                    mResult = "Sales Value In MYR must be a valid numeric value."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(10).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Sales Value GST Amount is empty. Zero amount shall be represented by 0."
+                    mResult = "Sales Value GST Amount is empty. Zero amount shall be represented by 0."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mStrArr.GetValue(10).ToString.Trim) Then
-                    isSuccess = "Sales Value GST Amount must be a valid numeric value."
+                    mResult = "Sales Value GST Amount must be a valid numeric value."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(11).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Sales Tax Code is empty. Please check your billing record."
+                    mResult = "Sales Tax Code is empty. Please check your billing record."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(14).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Foreign Currency Sales Amount is empty. Zero amount shall be represented by 0."
+                    mResult = "Foreign Currency Sales Amount is empty. Zero amount shall be represented by 0."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mStrArr.GetValue(14).ToString.Trim) Then
-                    isSuccess = "Foreign Currency Sales Amount must be a valid numeric value."
+                    mResult = "Foreign Currency Sales Amount must be a valid numeric value."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf CDec(mStrArr.GetValue(14).ToString.Trim) <> 0 _
                         AndAlso String.Compare(mStrArr.GetValue(13).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = String.Format("Sales Foreign Currency Code is empty since Foreign Currency Sales Amount is {0}.", _
+                    mResult = String.Format("Sales Foreign Currency Code is empty since Foreign Currency Sales Amount is {0}.", _
                                               mStrArr.GetValue(14).ToString.Trim)
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(15).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Foreign Currency Sales GST Amount is empty. Zero amount shall be represented by 0."
+                    mResult = "Foreign Currency Sales GST Amount is empty. Zero amount shall be represented by 0."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mStrArr.GetValue(15).ToString.Trim) Then
-                    isSuccess = "Foreign Currency Sales GST Amount must be a valid numeric value."
+                    mResult = "Foreign Currency Sales GST Amount must be a valid numeric value."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf CDec(mStrArr.GetValue(15).ToString.Trim) <> 0 _
                         AndAlso String.Compare(mStrArr.GetValue(13).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = String.Format("Sales Foreign Currency Code is empty since Foreign Currency Sales GST Amount is {0}.", _
+                    mResult = String.Format("Sales Foreign Currency Code is empty since Foreign Currency Sales GST Amount is {0}.", _
                                               mStrArr.GetValue(15).ToString.Trim)
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 ' Validation above only logs and counts errors. The record is still built and
@@ -157,29 +157,29 @@ Partial Public Class frmGafInfo
                 mG2Supply.ForeignCurrencySupplyGstAmount = FormatValueToDecimal(mStrArr.GetValue(15).ToString.Trim)
                 mG2Supply.UserId = pUser.UserId
                 mG2Supply.StatusId = 1
-                ' This overwrites any field error message left in isSuccess, so the function
+                ' This overwrites any field error message left in mResult, so the function
                 ' returns the insert result even after errors were logged for this line.
-                isSuccess = mG2Supply.G2SupplyInsert(aCnn, aTrxns)
+                mResult = mG2Supply.G2SupplyInsert(aCnn, aTrxns)
             Else
                 ' A column count mismatch is returned to the caller, not logged through
                 ' CaptureBatchFileError, and aErrCount is not incremented here. The count shown is
                 ' the number of delimiters, not the number of parts.
-                isSuccess = String.Format("Line {0}: There are {1} columns detected in this record line. Expected number of columns should be {2}.", _
+                mResult = String.Format("Line {0}: There are {1} columns detected in this record line. Expected number of columns should be {2}.", _
                                 aLineNo, (mStrArr.Length - 1), mColumnsCount)
             End If
 
-            CaptureGafTxtVer2LineSupply = isSuccess
+            CaptureGafTxtVer2LineSupply = mResult
         Catch ex As Exception
             ' Runtime errors are turned into a line message so the caller can log them and
             ' continue with later lines.
             Call Show_ErrorMessage(_ModuleName, mThisFuncName, ex, False)
-            isSuccess = String.Format("Line {0} with RTE: {1}.", aLineNo, ex.Message)
-            CaptureGafTxtVer2LineSupply = isSuccess
+            mResult = String.Format("Line {0} with RTE: {1}.", aLineNo, ex.Message)
+            CaptureGafTxtVer2LineSupply = mResult
         Finally
-            ' Clearing isSuccess here does not change the returned value, which is already held in
+            ' Clearing mResult here does not change the returned value, which is already held in
             ' the function-name variable.
             mThisFuncName = Nothing
-            isSuccess = Nothing
+            mResult = Nothing
             mStrArr = Nothing
             mColumnsCount = Nothing
         End Try
@@ -193,7 +193,7 @@ Partial Public Class frmGafInfo
                                                    ByRef aErrCount As Integer, aBatchFileId As Integer, aLineNo As Integer, _
                                                    aLine As String, aDelimiter As String) As String
         Dim mThisFuncName As String = "CaptureGafTxtVer2LinePurchase"
-        Dim isSuccess As String = Nothing
+        Dim mResult As String = Nothing
         Dim mStrArr() As String = Nothing
         Dim mColumnsCount As Integer = 0
 
@@ -202,15 +202,15 @@ Partial Public Class frmGafInfo
             mStrArr = aLine.Split(CChar(aDelimiter)) 'Reads current line
             If (mStrArr.Length - 1) = mColumnsCount Then
                 If mStrArr.GetValue(0).ToString.Trim.Length > 1 Then
-                    isSuccess = "Record identifier for Purchase record must be P."
+                    mResult = "Record identifier for Purchase record must be P."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(1).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Supplier Name is empty. Please check your billing record, this should be the name of your supplier."
+                    mResult = "Supplier Name is empty. Please check your billing record, this should be the name of your supplier."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 ' For purchases, field 12 is the tax code. Supplier BRN and GST number are
@@ -218,122 +218,122 @@ Partial Public Class frmGafInfo
                 ' below and skips these two checks.
                 If String.Compare(mStrArr.GetValue(12).ToString.Trim, String.Empty) <> 0 Then
                     If String.Compare(mStrArr.GetValue(2).ToString.Trim, String.Empty) = 0 Then
-                        isSuccess = "Supplier BRN is empty."
+                        mResult = "Supplier BRN is empty."
                         aErrCount += 1
-                        CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                        CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                     End If
 
                     If String.Compare(mStrArr.GetValue(3).ToString.Trim, String.Empty) = 0 Then
-                        isSuccess = "Supplier GST Number is empty."
+                        mResult = "Supplier GST Number is empty."
                         aErrCount += 1
-                        CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                        CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                     End If
                 End If
 
                 If String.Compare(mStrArr.GetValue(4).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Purchase Invoice Date is empty. Please check your billing record."
+                    mResult = "Purchase Invoice Date is empty. Please check your billing record."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not mStrArr.GetValue(4).ToString.Trim.Contains("/") Then
-                    isSuccess = "Purchase Invoice Date must be in format of dd/MM/yyyy."
+                    mResult = "Purchase Invoice Date must be in format of dd/MM/yyyy."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsDateValid(mStrArr.GetValue(4).ToString.Trim) Then
-                    isSuccess = "Purchase Invoice Date must be a valid date value."
+                    mResult = "Purchase Invoice Date must be a valid date value."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 ' The purchase layout has a posting date at field 5, which shifts invoice number,
                 ' line number, description and amounts one place right of the supply layout.
                 If String.Compare(mStrArr.GetValue(5).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Purchase Posting Date is empty. Please check your billing record."
+                    mResult = "Purchase Posting Date is empty. Please check your billing record."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not mStrArr.GetValue(5).ToString.Trim.Contains("/") Then
-                    isSuccess = "Purchase Posting Date must be in format of dd/MM/yyyy."
+                    mResult = "Purchase Posting Date must be in format of dd/MM/yyyy."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsDateValid(mStrArr.GetValue(5).ToString.Trim) Then
-                    isSuccess = "Purchase Posting Date must be a valid date value."
+                    mResult = "Purchase Posting Date must be a valid date value."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(6).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Purchase Invoice Number is empty. Please check your billing record."
+                    mResult = "Purchase Invoice Number is empty. Please check your billing record."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(8).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Purchase Line Number is empty. Please check your billing record."
+                    mResult = "Purchase Line Number is empty. Please check your billing record."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(9).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Purchase Product Description is empty. This should be the description of the product being purchased."
+                    mResult = "Purchase Product Description is empty. This should be the description of the product being purchased."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(10).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Purchase Value In MYR is empty. Zero amount shall be represented by 0."
+                    mResult = "Purchase Value In MYR is empty. Zero amount shall be represented by 0."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mStrArr.GetValue(10).ToString.Trim) Then
-                    isSuccess = "Purchase Value In MYR must be a valid numeric value."
+                    mResult = "Purchase Value In MYR must be a valid numeric value."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(11).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Purchase Value GST Amount is empty. Zero amount shall be represented by 0."
+                    mResult = "Purchase Value GST Amount is empty. Zero amount shall be represented by 0."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mStrArr.GetValue(11).ToString.Trim) Then
-                    isSuccess = "Purchase Value GST Amount must be a valid numeric value."
+                    mResult = "Purchase Value GST Amount must be a valid numeric value."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(12).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Purchase Tax Code is empty. Please check your billing record."
+                    mResult = "Purchase Tax Code is empty. Please check your billing record."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(14).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Foreign Currency Purchase Amount is empty. Zero amount shall be represented by 0."
+                    mResult = "Foreign Currency Purchase Amount is empty. Zero amount shall be represented by 0."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mStrArr.GetValue(14).ToString.Trim) Then
-                    isSuccess = "Foreign Currency Purchase Amount must be a valid numeric value."
+                    mResult = "Foreign Currency Purchase Amount must be a valid numeric value."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf CDec(mStrArr.GetValue(14).ToString.Trim) <> 0 _
                         AndAlso String.Compare(mStrArr.GetValue(13).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = String.Format("Foreign Currency Code is empty since Foreign Currency Purchase Amount is {0}.", _
+                    mResult = String.Format("Foreign Currency Code is empty since Foreign Currency Purchase Amount is {0}.", _
                                               mStrArr.GetValue(14).ToString.Trim)
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 If String.Compare(mStrArr.GetValue(15).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = "Foreign Currency Purchase GST Amount is empty. Zero amount shall be represented by 0."
+                    mResult = "Foreign Currency Purchase GST Amount is empty. Zero amount shall be represented by 0."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mStrArr.GetValue(15).ToString.Trim) Then
-                    isSuccess = "Foreign Currency Purchase GST Amount must be a valid numeric value."
+                    mResult = "Foreign Currency Purchase GST Amount must be a valid numeric value."
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf CDec(mStrArr.GetValue(15).ToString.Trim) <> 0 _
                         AndAlso String.Compare(mStrArr.GetValue(13).ToString.Trim, String.Empty) = 0 Then
-                    isSuccess = String.Format("Foreign Currency Code is empty since Foreign Currency Purchase GST Amount is {0}.", _
+                    mResult = String.Format("Foreign Currency Code is empty since Foreign Currency Purchase GST Amount is {0}.", _
                                               mStrArr.GetValue(15).ToString.Trim)
                     aErrCount += 1
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, isSuccess, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 Dim mG2Purchase As Gaf2Purchase = New Gaf2Purchase
@@ -356,21 +356,21 @@ Partial Public Class frmGafInfo
                 mG2Purchase.ForeignCurrencyPurchaseGstAmount = FormatValueToDecimal(mStrArr.GetValue(15).ToString.Trim)
                 mG2Purchase.UserId = pUser.UserId
                 mG2Purchase.StatusId = 1
-                isSuccess = mG2Purchase.G2PurchaseInsert(aCnn, aTrxns)
+                mResult = mG2Purchase.G2PurchaseInsert(aCnn, aTrxns)
             Else
-                isSuccess = String.Format("Line {0}: There are {1} columns detected in this record line. Expected number of columns should be {2}.", _
+                mResult = String.Format("Line {0}: There are {1} columns detected in this record line. Expected number of columns should be {2}.", _
                                 aLineNo, (mStrArr.Length - 1), mColumnsCount)
             End If
 
-            CaptureGafTxtVer2LinePurchase = isSuccess
+            CaptureGafTxtVer2LinePurchase = mResult
         Catch ex As Exception
             Call Show_ErrorMessage(_ModuleName, mThisFuncName, ex, False)
-            isSuccess = String.Format("Line {0} with RTE: {1}.", aLineNo, ex.Message)
-            CaptureGafTxtVer2LinePurchase = isSuccess
+            mResult = String.Format("Line {0} with RTE: {1}.", aLineNo, ex.Message)
+            CaptureGafTxtVer2LinePurchase = mResult
 
         Finally
             mThisFuncName = Nothing
-            isSuccess = Nothing
+            mResult = Nothing
             mStrArr = Nothing
             mColumnsCount = Nothing
         End Try
@@ -384,7 +384,7 @@ Partial Public Class frmGafInfo
     Private Function ReadTapReturnsFile(ByRef aCnn As MySqlConnection, ByRef aTrxns As MySqlTransaction) As String
         Dim mThisFuncName As String = "ReadTapReturnsFile"
         Dim mDelimiter As String = "|"
-        Dim isResult As String = Nothing
+        Dim mResult As String = Nothing
         Dim msg As String = Nothing
         Dim mData As String = Nothing
         Dim mLineNo As Integer = 0
@@ -411,20 +411,20 @@ Partial Public Class frmGafInfo
                     If String.Compare(mData.Trim, String.Empty) = 0 Then
                         mErrCount += 1
                         msg = String.Format("Line {0}: TAP record line should not be empty.", mLineNo)
-                        isResult = msg
+                        mResult = msg
                         Call CaptureBatchFileError(aCnn, aTrxns, _FileId, mLineNo, msg, mData)
                     Else
-                        isResult = CaptureTapReturns(aCnn, aTrxns, mErrCount, _FileId, mLineNo, mData, mDelimiter)
+                        mResult = CaptureTapReturns(aCnn, aTrxns, mErrCount, _FileId, mLineNo, mData, mDelimiter)
 
-                        If Not IsNumeric(isResult) Then
+                        If Not IsNumeric(mResult) Then
                             mErrCount += 1
-                            Call CaptureBatchFileError(aCnn, aTrxns, _FileId, mLineNo, isResult, mData)
+                            Call CaptureBatchFileError(aCnn, aTrxns, _FileId, mLineNo, mResult, mData)
                         End If
                     End If
                 ElseIf mLineNo > 1 Then
                     mErrCount += 1
                     msg = String.Format("Line {0}: TAP file should not have more than one line.", mLineNo)
-                    isResult = msg
+                    mResult = msg
                     Call CaptureBatchFileError(aCnn, aTrxns, _FileId, mLineNo, msg, mData)
                 End If
             Loop
@@ -434,17 +434,17 @@ Partial Public Class frmGafInfo
             ' zero errors and a Nothing result.
             Call UpdateBatchFile(aCnn, aTrxns, 4, _FileId, 0, 0, mErrCount)
 
-            ReadTapReturnsFile = isResult
+            ReadTapReturnsFile = mResult
         Catch ex As Exception
             ' An exception skips UpdateBatchFile, and the message is returned in place of a line
             ' result. Commit or rollback is left to the caller that owns aTrxns.
             Call Show_ErrorMessage(_ModuleName, mThisFuncName, ex, False)
-            isResult = ex.Message
-            ReadTapReturnsFile = isResult
+            mResult = ex.Message
+            ReadTapReturnsFile = mResult
         Finally
             mThisFuncName = Nothing
             mDelimiter = Nothing
-            isResult = Nothing
+            mResult = Nothing
             msg = Nothing
             mData = Nothing
             mLineNo = Nothing
