@@ -19,7 +19,7 @@ Public Class frmDBSetting
 #Region "Constructor"
     Public Sub New()
 
-        Dim fn_return As String = "New"
+        Dim fn_name As String = "New"
 
         Try
             'This call is required by the designer.
@@ -45,7 +45,7 @@ Public Class frmDBSetting
 
         Catch ex As Exception
             ' Constructor errors are shown here, not rethrown, so the form can still be created.
-            Call modCommon.Show_ErrorMessage(_ModuleName, fn_return, ex, False)
+            Call modCommon.Show_ErrorMessage(_ModuleName, fn_name, ex, False)
         End Try
     End Sub
 #End Region
@@ -55,7 +55,7 @@ Public Class frmDBSetting
                                          ByVal e As System.Windows.Forms.FormClosingEventArgs) _
                                          Handles Me.FormClosing
 
-        Dim fn_return As String = "frmDBSetting_FormClosing"
+        Dim fn_name As String = "frmDBSetting_FormClosing"
         Dim msgbox_message As String = vbNullString
         Dim msgbox_title As String = vbNullString
 
@@ -87,9 +87,9 @@ Public Class frmDBSetting
             End If
 
         Catch ex As Exception
-            Call modCommon.Show_ErrorMessage(_ModuleName, fn_return, ex, False)
+            Call modCommon.Show_ErrorMessage(_ModuleName, fn_name, ex, False)
         Finally
-            fn_return = vbNullString
+            fn_name = vbNullString
             msgbox_title = vbNullString
         End Try
     End Sub
@@ -98,7 +98,7 @@ Public Class frmDBSetting
                                   ByVal e As System.EventArgs) _
                                   Handles MyBase.Load
 
-        Dim fn_return As String = "frmDBSetting_Load"
+        Dim fn_name As String = "frmDBSetting_Load"
 
         Try
             ' Must run before ScreenInit, which resets _ChangesDetected after the fill has raised
@@ -108,9 +108,9 @@ Public Class frmDBSetting
             ' Save does its own connection check, so it does not depend on this button.
             Me.btnTest.Visible = False
         Catch ex As Exception
-            Call modCommon.Show_ErrorMessage(_ModuleName, fn_return, ex, False)
+            Call modCommon.Show_ErrorMessage(_ModuleName, fn_name, ex, False)
         Finally
-            fn_return = vbNullString
+            fn_name = vbNullString
         End Try
     End Sub
 
@@ -358,7 +358,7 @@ Public Class frmDBSetting
     Private Sub Button_Click(ByVal sender As Object, _
                              ByVal e As System.EventArgs)
 
-        Dim fn_return As String = "Button_Click"
+        Dim fn_name As String = "Button_Click"
         Dim control As Button = Nothing
         Dim control_name As String = vbNullString
 
@@ -379,9 +379,9 @@ Public Class frmDBSetting
                     Call Me.ExecuteTest()
             End Select
         Catch ex As Exception
-            Call modCommon.Show_ErrorMessage(_ModuleName, fn_return, ex, False)
+            Call modCommon.Show_ErrorMessage(_ModuleName, fn_name, ex, False)
         Finally
-            fn_return = vbNullString
+            fn_name = vbNullString
         End Try
     End Sub
 
@@ -391,14 +391,14 @@ Public Class frmDBSetting
     Private Sub TextBox_TextChanged(ByVal sender As Object, _
                                     ByVal e As System.EventArgs)
 
-        Dim fn_return As String = "TextBox_TextChanged"
+        Dim fn_name As String = "TextBox_TextChanged"
 
         Try
             Me._ChangesDetected = True
         Catch ex As Exception
-            Call modCommon.Show_ErrorMessage(_ModuleName, fn_return, ex, False)
+            Call modCommon.Show_ErrorMessage(_ModuleName, fn_name, ex, False)
         Finally
-            fn_return = vbNullString
+            fn_name = vbNullString
         End Try
     End Sub
 
@@ -409,7 +409,7 @@ Public Class frmDBSetting
     Private Sub TextBox_KeyPress(ByVal sender As Object, _
                                  ByVal e As System.Windows.Forms.KeyPressEventArgs)
 
-        Dim fn_return As String = "TextBox_KeyPress"
+        Dim fn_name As String = "TextBox_KeyPress"
         Dim control As TextBox = Nothing
         Dim control_name As String = vbNullString
 
@@ -434,9 +434,9 @@ Public Class frmDBSetting
                 End Select
             End If
         Catch ex As Exception
-            Call modCommon.Show_ErrorMessage(_ModuleName, fn_return, ex, False)
+            Call modCommon.Show_ErrorMessage(_ModuleName, fn_name, ex, False)
         Finally
-            fn_return = vbNullString
+            fn_name = vbNullString
         End Try
     End Sub
 #End Region

@@ -361,7 +361,7 @@ Public Class frmGafSummary
         Dim dInvoiceNo As Decimal = 0
         Dim hitInfo As GridHitInfo = Nothing
 
-        Dim parent As frmGafDetails = Nothing
+        Dim frmGafDetails As frmGafDetails = Nothing
 
         Try
             hitInfo = CType(sender, GridView).CalcHitInfo(New Point(e.X, e.Y))
@@ -380,7 +380,7 @@ Public Class frmGafSummary
                         ' column exists. Otherwise the lookup fails and the error is reported.
                         sTaxCode = CType(sender, GridView).GetRowCellValue(hitInfo.RowHandle, "Tax Code").ToString
                         If String.Compare(sTaxCode.Trim, String.Empty) <> 0 Then
-                            Form_Init(parent, _FileId, lblSection.Text, sTaxCode, sInvoiceNo, True)
+                            Form_Init(frmGafDetails, _FileId, lblSection.Text, sTaxCode, sInvoiceNo, True)
                         End If
                     End If
                 End If
@@ -395,7 +395,7 @@ Public Class frmGafSummary
             sTaxCode = Nothing
             procName = Nothing
             ' Runs on every path, after Form_Init has returned.
-            Form_Dispose(parent)
+            Form_Dispose(frmGafDetails)
         End Try
     End Sub
 
