@@ -17,9 +17,9 @@ Partial Public Class frmGafInfo
     ''' </summary>
     Private Function ImportGafTxtVer1(ByRef aCnn As MySqlConnection, ByRef aTrxns As MySqlTransaction) As String
         Dim l_FuncName As String = "ImportGafTxtVer1"
-        ' The header is kept in lower case because the line is lower-cased before the comparison.
-        ' The trailing pipe is part of the text.
-        Dim l_Format1Header As String = "c|c2_companyname|c3_companybrn|c4_companygstno|c5_periodstart|c6_periodend|c7_gafcreationdate|c8_softwareversion|c9_gafversion|"
+        ' The GAF 2.0 company header, kept in lower case because the line is lower-cased before the
+        ' comparison. The trailing pipe is part of the text.
+        Dim l_Format2Header As String = "c|c2_companyname|c3_companybrn|c4_companygstno|c5_periodstart|c6_periodend|c7_gafcreationdate|c8_softwareversion|c9_gafversion|"
 
         Dim l_Line As String = Nothing
         Dim l_UISummaryInfo As String = Nothing
@@ -85,7 +85,7 @@ Partial Public Class frmGafInfo
                             ' Any line that equals this header text, ignoring case and surrounding
                             ' spaces, ends the whole import at once with this message. This
                             ' applies to every line, not only the first.
-                            If String.Compare(l_Line.Trim().ToLower(), l_Format1Header) = 0 Then
+                            If String.Compare(l_Line.Trim().ToLower(), l_Format2Header) = 0 Then
                                 l_Message = "The selected file does not match GAF 1.0 format."
 
                                 MessageBox.Show(l_Message, "Invalid File Format!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -20,8 +20,8 @@ Partial Public Class frmGafInfo
                                        ByVal aLine As String, _
                                        ByVal aDelimiter As String) As String
 
-        Dim mErrDesc As String = "CaptureTapReturns"
-        Dim mBuildReason As String = Nothing 'start with null as it's purpose is for strings that build up in reason
+        Dim mThisFuncName As String = "CaptureTapReturns"
+        Dim mResult As String = Nothing
         Dim mArr() As String = Nothing
         Dim mNumColumns As Integer = 0
 
@@ -68,164 +68,164 @@ Partial Public Class frmGafInfo
                 If String.Compare(mArr.GetValue(0).ToString.Trim, String.Empty) = 0 Then
                     ' Empty is tested before IsNumeric so a blank field gets its own message.
                     ' Because the branches use ElseIf, each field logs at most one message.
-                    mBuildReason = "Standard Rated Supply is empty. Zero amount shall be represented by 0."
+                    mResult = "Standard Rated Supply is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(0).ToString.Trim) Then
-                    mBuildReason = "Standard Rated Supply must be a valid numeric value."
+                    mResult = "Standard Rated Supply must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 'Output Tax (*is mandatory *should be numeric value))
                 If String.Compare(mArr.GetValue(1).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Output Tax is empty. Zero amount shall be represented by 0."
+                    mResult = "Output Tax is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(1).ToString.Trim) Then
-                    mBuildReason = "Output Tax must be a valid numeric value."
+                    mResult = "Output Tax must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 'Standard Rated Acquisition (*is mandatory *should be numeric value))
                 If String.Compare(mArr.GetValue(2).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Standard Rated Acquisition is empty. Zero amount shall be represented by 0."
+                    mResult = "Standard Rated Acquisition is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(2).ToString.Trim) Then
-                    mBuildReason = "Standard Rated Acquisition must be a valid numeric value."
+                    mResult = "Standard Rated Acquisition must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 'Input Tax (*is mandatory *should be numeric value))
                 If String.Compare(mArr.GetValue(3).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Input Tax is empty. Zero amount shall be represented by 0."
+                    mResult = "Input Tax is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(3).ToString.Trim) Then
-                    mBuildReason = "Input Tax must be a valid numeric value."
+                    mResult = "Input Tax must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 'Carry Forward (*is mandatory *should be numeric value))
                 If String.Compare(mArr.GetValue(4).ToString.Trim, String.Empty) = 0 Then
                     ' Carry Forward is a flag rather than an amount, so its messages speak of 1
                     ' and 0. It is the only field that also has an exact-value check.
-                    mBuildReason = "Carry Forward is empty. True should be represented by 1 and False should be represented by 0."
+                    mResult = "Carry Forward is empty. True should be represented by 1 and False should be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(4).ToString.Trim) Then
-                    mBuildReason = "Carry Forward must be a valid numeric value, where 1 represents True and 0 represents False."
+                    mResult = "Carry Forward must be a valid numeric value, where 1 represents True and 0 represents False."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf (String.Compare(mArr.GetValue(4).ToString.Trim, "1") <> 0) And (String.Compare(mArr.GetValue(4).ToString.Trim, "0") <> 0) Then
                     ' The match is on the trimmed text, not the number. Forms such as "1.0", "01"
                     ' or "+1" pass IsNumeric but still fail here.
-                    mBuildReason = "Carry Forward must be either 1 or 0, where 1 represents True and 0 represents False."
+                    mResult = "Carry Forward must be either 1 or 0, where 1 represents True and 0 represents False."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 'Local Supplies (*is mandatory *should be numeric value))
                 If String.Compare(mArr.GetValue(5).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Local Supplies is empty. Zero amount shall be represented by 0."
+                    mResult = "Local Supplies is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(5).ToString.Trim) Then
-                    mBuildReason = "Local Supplies must be a valid numeric value."
+                    mResult = "Local Supplies must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 'Export Supplies (*is mandatory *should be numeric value))
                 If String.Compare(mArr.GetValue(6).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Export Supplies is empty. Zero amount shall be represented by 0."
+                    mResult = "Export Supplies is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(6).ToString.Trim) Then
-                    mBuildReason = "Export Supplies must be a valid numeric value."
+                    mResult = "Export Supplies must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 'Exempt Supplies (*is mandatory *should be numeric value))
                 If String.Compare(mArr.GetValue(7).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Exempt Supplies is empty. Zero amount shall be represented by 0."
+                    mResult = "Exempt Supplies is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(7).ToString.Trim) Then
-                    mBuildReason = "Exempt Supplies must be a valid numeric value."
+                    mResult = "Exempt Supplies must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 'Supplies GST Relief (*is mandatory *should be numeric value))
                 If String.Compare(mArr.GetValue(8).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Supplies GST Relief is empty. Zero amount shall be represented by 0."
+                    mResult = "Supplies GST Relief is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(8).ToString.Trim) Then
-                    mBuildReason = "Supplies GST Relief must be a valid numeric value."
+                    mResult = "Supplies GST Relief must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 'Goods Imported Under ATS (*is mandatory *should be numeric value))
                 If String.Compare(mArr.GetValue(9).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Goods Imported Under ATS is empty. Zero amount shall be represented by 0."
+                    mResult = "Goods Imported Under ATS is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(9).ToString.Trim) Then
-                    mBuildReason = "Goods Imported Under ATS must be a valid numeric value."
+                    mResult = "Goods Imported Under ATS must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 'Other Supplies (*is mandatory *should be numeric value))
                 If String.Compare(mArr.GetValue(10).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Other Supplies is empty. Zero amount shall be represented by 0."
+                    mResult = "Other Supplies is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(10).ToString.Trim) Then
-                    mBuildReason = "Other Supplies must be a valid numeric value."
+                    mResult = "Other Supplies must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 'Capital Goods Acquired (*is mandatory *should be numeric value))
                 If String.Compare(mArr.GetValue(11).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Capital Goods Acquired is empty. Zero amount shall be represented by 0."
+                    mResult = "Capital Goods Acquired is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(11).ToString.Trim) Then
-                    mBuildReason = "Capital Goods Acquired must be a valid numeric value."
+                    mResult = "Capital Goods Acquired must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 'Bad Debt Relief (*is mandatory *should be numeric value))
                 If String.Compare(mArr.GetValue(12).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Bad Debt Relief is empty. Zero amount shall be represented by 0."
+                    mResult = "Bad Debt Relief is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(12).ToString.Trim) Then
-                    mBuildReason = "Bad Debt Relief must be a valid numeric value."
+                    mResult = "Bad Debt Relief must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 'Bad Debt Recovered (*is mandatory *should be numeric value))
                 If String.Compare(mArr.GetValue(13).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Bad Debt Recovered is empty. Zero amount shall be represented by 0."
+                    mResult = "Bad Debt Recovered is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(13).ToString.Trim) Then
-                    mBuildReason = "Bad Debt Recovered must be a valid numeric value."
+                    mResult = "Bad Debt Recovered must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 ' Major Industry Code 1 / 1a
@@ -234,105 +234,105 @@ Partial Public Class frmGafInfo
                     ' mandatory. The code just before it (14, 16, 18, 20, 22) is checked only when
                     ' that value is above zero. A zero or negative value lets the code be blank or
                     ' non-numeric with no error logged.
-                    mBuildReason = "Value for Major Industry Code 1 is empty. Zero amount shall be represented by 0."
+                    mResult = "Value for Major Industry Code 1 is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(15).ToString.Trim) Then
-                    mBuildReason = "Value for Major Industry Code 1 must be a valid numeric value."
+                    mResult = "Value for Major Industry Code 1 must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf CDec(mArr.GetValue(15).ToString.Trim) > 0 Then
                     ' CDec is reached only after IsNumeric has passed. IsNumeric also accepts
                     ' values too large for Decimal, such as "1e30". CDec then fails, and the whole
                     ' line ends in the Catch with an RTE message instead of a logged field error.
                     If Not IsNumeric(mArr.GetValue(14).ToString.Trim) Then
-                        mBuildReason = "Major Industry Code 1 must be a valid numeric value."
+                        mResult = "Major Industry Code 1 must be a valid numeric value."
                         aErrCount = (aErrCount + 1)
-                        CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                        CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                     End If
                 End If
 
                 ' Major Industry Code 2 / 2a
                 If String.Compare(mArr.GetValue(17).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Value for Major Industry Code 2 is empty. Zero amount shall be represented by 0."
+                    mResult = "Value for Major Industry Code 2 is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(17).ToString.Trim) Then
-                    mBuildReason = "Value for Major Industry Code 2 must be a valid numeric value."
+                    mResult = "Value for Major Industry Code 2 must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf CDec(mArr.GetValue(17).ToString.Trim) > 0 Then
                     If Not IsNumeric(mArr.GetValue(16).ToString.Trim) Then
-                        mBuildReason = "Major Industry Code 2 must be a valid numeric value."
+                        mResult = "Major Industry Code 2 must be a valid numeric value."
                         aErrCount = (aErrCount + 1)
-                        CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                        CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                     End If
                 End If
 
                 ' Major Industry Code 3 / 3a
                 If String.Compare(mArr.GetValue(19).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Value for Major Industry Code 3 is empty. Zero amount shall be represented by 0."
+                    mResult = "Value for Major Industry Code 3 is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(19).ToString.Trim) Then
-                    mBuildReason = "Value for Major Industry Code 3 must be a valid numeric value."
+                    mResult = "Value for Major Industry Code 3 must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf CDec(mArr.GetValue(19).ToString.Trim) > 0 Then
                     If Not IsNumeric(mArr.GetValue(18).ToString.Trim) Then
-                        mBuildReason = "Major Industry Code 3 must be a valid numeric value."
+                        mResult = "Major Industry Code 3 must be a valid numeric value."
                         aErrCount = (aErrCount + 1)
-                        CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                        CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                     End If
                 End If
 
                 ' Major Industry Code 4 / 4a
                 If String.Compare(mArr.GetValue(21).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Value for Major Industry Code 4 is empty. Zero amount shall be represented by 0."
+                    mResult = "Value for Major Industry Code 4 is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(21).ToString.Trim) Then
-                    mBuildReason = "Value for Major Industry Code 4 must be a valid numeric value."
+                    mResult = "Value for Major Industry Code 4 must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf CDec(mArr.GetValue(21).ToString.Trim) > 0 Then
                     If Not IsNumeric(mArr.GetValue(20).ToString.Trim) Then
-                        mBuildReason = "Major Industry Code 4 must be a valid numeric value."
+                        mResult = "Major Industry Code 4 must be a valid numeric value."
                         aErrCount = (aErrCount + 1)
-                        CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                        CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                     End If
                 End If
 
                 ' Major Industry Code 5 / 5a
                 If String.Compare(mArr.GetValue(23).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Value for Major Industry Code 5 is empty. Zero amount shall be represented by 0."
+                    mResult = "Value for Major Industry Code 5 is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(23).ToString.Trim) Then
-                    mBuildReason = "Value for Major Industry Code 5 must be a valid numeric value."
+                    mResult = "Value for Major Industry Code 5 must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf CDec(mArr.GetValue(23).ToString.Trim) > 0 Then
                     If Not IsNumeric(mArr.GetValue(22).ToString.Trim) Then
-                        mBuildReason = "Major Industry Code 5 must be a valid numeric value."
+                        mResult = "Major Industry Code 5 must be a valid numeric value."
                         aErrCount = (aErrCount + 1)
-                        CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                        CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                     End If
                 End If
 
                 'Others Value (*is mandatory *should be numeric value))
                 If String.Compare(mArr.GetValue(24).ToString.Trim, String.Empty) = 0 Then
-                    mBuildReason = "Others Value is empty. Zero amount shall be represented by 0."
+                    mResult = "Others Value is empty. Zero amount shall be represented by 0."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 ElseIf Not IsNumeric(mArr.GetValue(24).ToString.Trim) Then
-                    mBuildReason = "Others Value must be a valid numeric value."
+                    mResult = "Others Value must be a valid numeric value."
                     aErrCount = (aErrCount + 1)
-                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mBuildReason, aLine)
+                    CaptureBatchFileError(aCnn, aTrxns, aBatchFileId, aLineNo, mResult, aLine)
                 End If
 
                 'DON'T DO ANY VALIDATION HERE. PUT IT ABOVE THIS COMMENT.
-                mBuildReason = New rennoVex.GstTapReturns() With {
+                mResult = New rennoVex.GstTapReturns() With {
                     .BatchFileId = aBatchFileId,
                     .FileName = Path.GetFileName(txtTapFileLocation.Text.Trim),
                     .C1 = FormatValueToDecimal(mArr.GetValue(0).ToString.Trim),
@@ -366,25 +366,25 @@ Partial Public Class frmGafInfo
 
             Else
                 'in valid line input...'
-                mBuildReason = String.Format("Line {0}: There are {1} columns detected in this record line. Expected number of columns should be {2}.", aLineNo, mArr.Length, mNumColumns + 1)
+                mResult = String.Format("Line {0}: There are {1} columns detected in this record line. Expected number of columns should be {2}.", aLineNo, mArr.Length, mNumColumns + 1)
             End If
             ' On the matching path this is the result of TapReturnInsert, which replaced every
             ' per-field message built above. Field errors reach the batch only through
             ' CaptureBatchFileError, never through this return value.
-            Return mBuildReason
+            Return mResult
         Catch ex As Exception
             ' Any runtime error is shown and turned into a returned message, not rethrown. This
             ' includes a failed insert or a CDec overflow, so the caller gets a string rather than
             ' an exception. This Catch does not touch aTrxns.
-            Show_ErrorMessage(_ModuleName, mErrDesc, ex, False)
-            mBuildReason = String.Format("Line {0} with RTE: {1}.", aLineNo, ex.Message)
-            Return mBuildReason
+            Show_ErrorMessage(_ModuleName, mThisFuncName, ex, False)
+            mResult = String.Format("Line {0} with RTE: {1}.", aLineNo, ex.Message)
+            Return mResult
         Finally
-            ' Return has already taken its value before Finally runs, so clearing mBuildReason
+            ' Return has already taken its value before Finally runs, so clearing mResult
             ' here does not change what the caller receives. Setting mNumColumns to Nothing just
             ' makes the Integer 0.
-            mErrDesc = Nothing
-            mBuildReason = Nothing
+            mThisFuncName = Nothing
+            mResult = Nothing
             mArr = Nothing
             mNumColumns = Nothing
         End Try
